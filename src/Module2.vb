@@ -34,7 +34,7 @@ Module Module2
     End Sub
     Public Function AppPath() As String
         Dim szPath As String
-        szPath = System.IO.Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly.GetName.CodeBase.ToString)
+        szPath = System.IO.Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly.Location)
         Return szPath
 
     End Function
@@ -155,7 +155,7 @@ Public Class Initialize_App
             If Len(strserial) < 15 Then
                 strserial = "12" & "10" & "0" & _
                 CType(Month(Date.Today) + 10, String) & _
-                CType(Day(Date.Today) + 10, String) & _
+                CType(DateAndTime.Day(Date.Today) + 10, String) & _
                 CType((Month(Date.Today) + 10), String) & _
                 CType((Second(Date.Now) + 10), String) & _
                 CType((Hour(Date.Now) + 10), String) & "00" & _

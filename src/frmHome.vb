@@ -1245,7 +1245,7 @@ Partial Public Class frmHome
     End Sub
 
     Private Sub frmHome_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        If Not Connected Then Connect()
+        If Not Initialize_App.Connected Then Initialize_App.Connect()
         ' Setting SelectedIndex raises CboLstTmp_SelectedIndexChanged, which loads the list tree
         ' the first time.
         CboLstTmp.SelectedIndex = 0
@@ -1261,7 +1261,7 @@ Partial Public Class frmHome
         End If
         If App_State = 0 Then
             ' Remaining uses are 15 minus (Get_Set_Count - 1); for example, a count of 3 shows 13.
-            MsgBox("Evaluation Version will Expire After " & 15 - CInt(Get_Set_Count - 1) & " Uses. Please Register")
+            MsgBox("Evaluation Version will Expire After " & 15 - CInt(Initialize_App.Get_Set_Count - 1) & " Uses. Please Register")
         End If
         ' Set last so Resize events raised while loading do not relayout before the form is ready.
         bool_initialize = True

@@ -262,7 +262,7 @@ Partial Public Class frmItemView
                             ' ImageIndexes must already be sized to cover this column position.
                             ' Val reads leading digits, so "3x" gives image 3.
                             ImageIndexes(intI) = Val(strValue(intI))
-                            pictureBox(intI).Image = ImageList1.Images(Val(strValue(intI)))
+                            pictureBox(intI).Image = ImageList1.Images(CInt(Val(strValue(intI))))
 
                         Else
                             ImageIndexes(intI) = 0

@@ -268,10 +268,10 @@ dataid:
                             If Split(objReadWrite.strType, ",")(shtColCount - 4) = "Image" Or Split(objReadWrite.strType, ",")(shtColCount - 4) = "State" Then
 
                                 If Split(objReadWrite.strType, ",")(shtColCount - 4) = "Image" Then
-                                    objReadWrite.flgGrid.SetCellImage(objReadWrite.flgGrid.Rows.Count - 1, shtColCount, objReadWrite.ImageListFlag.Images(Val(dr(shtColCount))))
+                                    objReadWrite.flgGrid.SetCellImage(objReadWrite.flgGrid.Rows.Count - 1, shtColCount, objReadWrite.ImageListFlag.Images(CInt(Val(dr(shtColCount)))))
 
                                 ElseIf Split(objReadWrite.strType, ",")(shtColCount - 4) = "State" Then
-                                    objReadWrite.flgGrid.SetCellImage(objReadWrite.flgGrid.Rows.Count - 1, shtColCount, objReadWrite.ImageListState.Images(Val(dr(shtColCount))))
+                                    objReadWrite.flgGrid.SetCellImage(objReadWrite.flgGrid.Rows.Count - 1, shtColCount, objReadWrite.ImageListState.Images(CInt(Val(dr(shtColCount)))))
                                 End If
                             Else
                                 objReadWrite.flgGrid.Item(objReadWrite.flgGrid.Rows.Count - 1, shtColCount) = dr.Item(shtColCount)
@@ -307,10 +307,10 @@ dataid:
                                 If Split(objReadWrite.strType, ",")(shtColCount - 4) = "Image" Or Split(objReadWrite.strType, ",")(shtColCount - 4) = "State" Then
 
                                     If Split(objReadWrite.strType, ",")(shtColCount - 4) = "Image" Then
-                                        objReadWrite.flgGrid.SetCellImage(ndParent.Row.Index + ndParent.Children, shtColCount, objReadWrite.ImageListFlag.Images(Val(dr(shtColCount))))
+                                        objReadWrite.flgGrid.SetCellImage(ndParent.Row.Index + ndParent.Children, shtColCount, objReadWrite.ImageListFlag.Images(CInt(Val(dr(shtColCount)))))
 
                                     ElseIf Split(objReadWrite.strType, ",")(shtColCount - 4) = "State" Then
-                                        objReadWrite.flgGrid.SetCellImage(ndParent.Row.Index + ndParent.Children, shtColCount, objReadWrite.ImageListState.Images(Val(dr(shtColCount))))
+                                        objReadWrite.flgGrid.SetCellImage(ndParent.Row.Index + ndParent.Children, shtColCount, objReadWrite.ImageListState.Images(CInt(Val(dr(shtColCount)))))
                                     End If
                                 Else
                                     objReadWrite.flgGrid.Item(ndParent.Row.Index + ndParent.Children, shtColCount) = dr.Item(shtColCount)
@@ -340,10 +340,10 @@ dataid:
                                 If Split(objReadWrite.strType, ",")(shtColCount - 4) = "Image" Or Split(objReadWrite.strType, ",")(shtColCount - 4) = "State" Then
 
                                     If Split(objReadWrite.strType, ",")(shtColCount - 4) = "Image" Then
-                                        objReadWrite.flgGrid.SetCellImage(ndParent.Row.Index + ndParent.Children, shtColCount, objReadWrite.ImageListFlag.Images(Val(dr(shtColCount))))
+                                        objReadWrite.flgGrid.SetCellImage(ndParent.Row.Index + ndParent.Children, shtColCount, objReadWrite.ImageListFlag.Images(CInt(Val(dr(shtColCount)))))
 
                                     ElseIf Split(objReadWrite.strType, ",")(shtColCount - 4) = "State" Then
-                                        objReadWrite.flgGrid.SetCellImage(ndParent.Row.Index + ndParent.Children, shtColCount, objReadWrite.ImageListState.Images(Val(dr(shtColCount))))
+                                        objReadWrite.flgGrid.SetCellImage(ndParent.Row.Index + ndParent.Children, shtColCount, objReadWrite.ImageListState.Images(CInt(Val(dr(shtColCount)))))
                                     End If
                                 Else
                                     objReadWrite.flgGrid.Item(ndParent.Row.Index + ndParent.Children, shtColCount) = dr.Item(shtColCount)

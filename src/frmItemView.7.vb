@@ -132,9 +132,9 @@ Partial Public Class frmItemView
                             ' cell shows that image instead of the number.
                             If Split(objReadWrite.strType, ",")(intIRow - 4) = "Image" Or Split(objReadWrite.strType, ",")(intIRow - 4) = "State" Then
                                 If Split(objReadWrite.strType, ",")(intIRow - 4) = "Image" Then
-                                    objReadWrite.flgGrid.SetCellImage(intNewRowIndex, intIRow, objReadWrite.ImageListFlag.Images(Val(dr(intIRow))))
+                                    objReadWrite.flgGrid.SetCellImage(intNewRowIndex, intIRow, objReadWrite.ImageListFlag.Images(CInt(Val(dr(intIRow)))))
                                 ElseIf Split(objReadWrite.strType, ",")(intIRow - 4) = "State" Then
-                                    objReadWrite.flgGrid.SetCellImage(intNewRowIndex, intIRow, objReadWrite.ImageListState.Images(Val(dr(intIRow))))
+                                    objReadWrite.flgGrid.SetCellImage(intNewRowIndex, intIRow, objReadWrite.ImageListState.Images(CInt(Val(dr(intIRow)))))
                                 End If
                             Else
                                 objReadWrite.flgGrid.Item(intNewRowIndex, intIRow) = dr(intIRow)
@@ -155,9 +155,9 @@ Partial Public Class frmItemView
                             If intIRow > 3 Then
                                 If Split(objReadWrite.strType, ",")(intIRow - 4) = "Image" Or Split(objReadWrite.strType, ",")(intIRow - 4) = "State" Then
                                     If Split(objReadWrite.strType, ",")(intIRow - 4) = "Image" Then
-                                        objReadWrite.flgGrid.SetCellImage(node1.Row.Index, intIRow, objReadWrite.ImageListFlag.Images(Val(dr(intIRow))))
+                                        objReadWrite.flgGrid.SetCellImage(node1.Row.Index, intIRow, objReadWrite.ImageListFlag.Images(CInt(Val(dr(intIRow)))))
                                     ElseIf Split(objReadWrite.strType, ",")(intIRow - 4) = "State" Then
-                                        objReadWrite.flgGrid.SetCellImage(node1.Row.Index, intIRow, objReadWrite.ImageListState.Images(Val(dr(intIRow))))
+                                        objReadWrite.flgGrid.SetCellImage(node1.Row.Index, intIRow, objReadWrite.ImageListState.Images(CInt(Val(dr(intIRow)))))
                                     End If
                                 Else
                                     objReadWrite.flgGrid.Item(node1.Row.Index, intIRow) = dr(intIRow)
@@ -172,9 +172,9 @@ Partial Public Class frmItemView
                             If intIRow > 3 Then
                                 If Split(objReadWrite.strType, ",")(intIRow - 4) = "Image" Or Split(objReadWrite.strType, ",")(intIRow - 4) = "State" Then
                                     If Split(objReadWrite.strType, ",")(intIRow - 4) = "Image" Then
-                                        objReadWrite.flgGrid.SetCellImage(node1.Row.Index, intIRow, objReadWrite.ImageListFlag.Images(Val(dr(intIRow))))
+                                        objReadWrite.flgGrid.SetCellImage(node1.Row.Index, intIRow, objReadWrite.ImageListFlag.Images(CInt(Val(dr(intIRow)))))
                                     ElseIf Split(objReadWrite.strType, ",")(intIRow - 4) = "State" Then
-                                        objReadWrite.flgGrid.SetCellImage(node1.Row.Index, intIRow, objReadWrite.ImageListState.Images(Val(dr(intIRow))))
+                                        objReadWrite.flgGrid.SetCellImage(node1.Row.Index, intIRow, objReadWrite.ImageListState.Images(CInt(Val(dr(intIRow)))))
                                     End If
                                 Else
                                     objReadWrite.flgGrid.Item(node1.Row.Index, intIRow) = dr(intIRow)

@@ -3,6 +3,11 @@ Partial Class frmNotes
 
 #Region " Windows Form Designer generated code "
 
+    Public Sub New()
+        MyBase.New()
+        InitializeComponent()
+    End Sub
+
     Friend WithEvents cmdDone As System.Windows.Forms.Button
 	Friend WithEvents Label8 As System.Windows.Forms.Label
 	Friend WithEvents txtNote As System.Windows.Forms.TextBox
