@@ -1051,8 +1051,8 @@ Partial Public Class frmHome
                 strEvent = rec.Fields("LTID").ToString
                 rec.Close()
                 rec.Open("Select * from Details", con, LockType.Locktype_Optimistic)
-                ' A new template starts with two Details rows: ColID 1 at OrderNo 0, and ColID 6
-                ' at OrderNo 1 marked as default.
+                ' A new template starts with three Details rows: ColID 1 at OrderNo 0, ColID 6
+                ' at OrderNo 1 marked as default, and the Notes column 9 last.
                 With rec
                     .AddNew()
                     .Fields("LTID").Value = strEvent
@@ -1064,6 +1064,11 @@ Partial Public Class frmHome
                     .Fields("ColID").Value = 6
                     .Fields("IsDefault").Value = True
                     .Fields("OrderNo").Value = 1
+                    .AddNew()
+                    .Fields("LTID").Value = strEvent
+                    .Fields("ColID").Value = 9
+                    .Fields("IsDefault").Value = False
+                    .Fields("OrderNo").Value = 2
                     .Update()
                 End With
                 rec.Close()

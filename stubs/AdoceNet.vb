@@ -21,6 +21,7 @@ Namespace InTheHand.AdoceNet
         Private con As AdoceConnection
         Private table As String
         Private names As New List(Of String)
+        Private types As New Dictionary(Of String, String)(StringComparer.OrdinalIgnoreCase)
         Private rows As New List(Of Object())
         Private rowIds As New List(Of Long)
         Private pos As Integer
@@ -28,7 +29,7 @@ Namespace InTheHand.AdoceNet
 
         Public Sub Open(ByVal sql As String, ByVal con As AdoceConnection, Optional ByVal lock As LockType = LockType.ReadOnly)
             Me.con = con
-            names.Clear() : rows.Clear() : rowIds.Clear()
+            names.Clear() : rows.Clear() : rowIds.Clear() : types.Clear()
             pos = 0
             table = Nothing
             ' Only a SELECT of one table can be written back; its rows carry their rowid.
@@ -37,6 +38,11 @@ Namespace InTheHand.AdoceNet
             If m.Success AndAlso Not Regex.IsMatch(m.Groups(3).Value, "\bjoin\b|^\s*,", RegexOptions.IgnoreCase) Then
                 table = m.Groups(2).Value
                 query = "SELECT rowid, " & m.Groups(1).Value & " FROM " & table & m.Groups(3).Value
+                Using cmd As New SqliteCommand("PRAGMA table_info(" & table & ")", con.Inner), reader As SqliteDataReader = cmd.ExecuteReader()
+                    While reader.Read()
+                        types(CStr(reader("name"))) = CStr(reader("type"))
+                    End While
+                End Using
             End If
             Dim first As Integer = If(table Is Nothing, 0, 1)
             Using cmd As New SqliteCommand(query, con.Inner), reader As SqliteDataReader = cmd.ExecuteReader()
@@ -127,11 +133,7 @@ Namespace InTheHand.AdoceNet
         Friend Sub SetValue(ByVal index As Integer, ByVal value As Object)
             Dim row As Object() = rows(pos)
             Dim type As String = ""
-            Using cmd As New SqliteCommand("PRAGMA table_info(" & table & ")", con.Inner), reader As SqliteDataReader = cmd.ExecuteReader()
-                While reader.Read()
-                    If String.Equals(CStr(reader("name")), names(index), StringComparison.OrdinalIgnoreCase) Then type = CStr(reader("type"))
-                End While
-            End Using
+            types.TryGetValue(names(index), type)
             ' Booleans are 1/0 in a BOOLEAN column and "True"/"False" in a text one, as the
             ' handheld's database gave them back.
             If value Is Nothing OrElse IsDBNull(value) Then

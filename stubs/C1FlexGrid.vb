@@ -348,13 +348,13 @@ Namespace C1.Win.C1FlexGrid
         End Sub
 
         ''' <summary>
-        ''' A press on a cell selects it; on a node's glyph in the tree column it opens or closes
+        ''' A press on a cell below the header selects it; on a node's glyph in the tree column it opens or closes
         ''' the node. Click follows, raised by the control itself.
         ''' </summary>
         Protected Overrides Sub OnMouseDown(ByVal e As MouseEventArgs)
             Dim shown As List(Of Integer) = VisibleRows()
             Dim k As Integer = (e.Y - AutoScrollPosition.Y) \ RowHeight
-            If k >= 0 AndAlso k < shown.Count Then
+            If k >= 0 AndAlso k < shown.Count AndAlso shown(k) >= Rows.Fixed Then
                 Dim x As Integer = 0
                 For c As Integer = 0 To Cols.Count - 1
                     If Cols(c).Width > 0 AndAlso e.X >= x AndAlso e.X < x + Cols(c).Width Then

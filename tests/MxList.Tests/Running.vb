@@ -1,0 +1,76 @@
+Imports System.Reflection
+Imports System.Threading
+
+''' <summary>
+''' The program started as a user starts it (Module2.Main, behind its evaluation check), on a
+''' thread of its own, over a fresh copy of the shipped database. Steps run on its UI thread;
+''' message boxes are answered as the test says and their text is kept in Messages.
+''' </summary>
+Public NotInheritable Class Running
+    Implements IDisposable
+
+    Public Shared ReadOnly Messages As New List(Of String)
+    Public Shared ReadOnly Answers As New Queue(Of String)
+    Private ReadOnly ui As Thread
+
+    Public Sub New()
+        Dim dir As String = Path.GetDirectoryName(GetType(frmHome).Assembly.Location)
+        File.Delete(Path.Combine(dir, "db_MxList1"))
+        File.Copy(Path.Combine(dir, "db_MxList1.shipped"), Path.Combine(dir, "db_MxList1"))
+        ' A first start on this machine: test.runsettings gives the tests a home of their own.
+        Microsoft.Win32.Registry.CurrentUser.DeleteSubKeyTree("Software\CYVELORTech", False)
+        Messages.Clear()
+        Answers.Clear()
+        For Each f As FieldInfo In GetType(frmHome).Assembly.GetType("MxList.Module3").GetFields()
+            If GetType(Form).IsAssignableFrom(f.FieldType) Then f.SetValue(Nothing, Nothing)
+        Next
+        ui = New Thread(AddressOf RunProgram)
+        ui.SetApartmentState(ApartmentState.STA)
+        ui.IsBackground = True
+        ui.Start()
+        For i As Integer = 1 To 200
+            If objHome IsNot Nothing AndAlso objHome.IsHandleCreated AndAlso Messages.Count > 0 Then Exit For
+            Thread.Sleep(50)
+        Next
+        Settle()
+    End Sub
+
+    Private Sub RunProgram()
+        Dim answerer As New System.Windows.Forms.Timer With {.Interval = 50}
+        AddHandler answerer.Tick, AddressOf AnswerMessageBoxes
+        answerer.Start()
+        Module2.Main()
+        answerer.Dispose()
+    End Sub
+
+    Private Shared Sub AnswerMessageBoxes(ByVal sender As Object, ByVal e As EventArgs)
+        For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
+            If f.GetType().Name <> "MessageBoxForm" OrElse Not f.Visible Then Continue For
+            Dim type As Type = f.GetType()
+            Dim text As String = CStr(type.GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f))
+            Dim buttons As Button() = CType(type.GetField("buttons", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f), Button())
+            Messages.Add(text)
+            Dim answer As String = If(Answers.Count > 0, Answers.Dequeue(), Nothing)
+            Dim chosen As Button = buttons.FirstOrDefault(Function(b) b IsNot Nothing AndAlso (answer Is Nothing OrElse b.Text.Replace("&", "") = answer))
+            chosen.PerformClick()
+        Next
+    End Sub
+
+    ''' <summary>Runs a step on the program's UI thread and lets it finish its work.</summary>
+    Public Sub [Do](ByVal stepToRun As Action)
+        objHome.Invoke(stepToRun)
+        Settle()
+    End Sub
+
+    Private Sub Settle()
+        objHome.Invoke(New Action(AddressOf Application.DoEvents))
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        ' Home's own Closing calls Application.Exit, which under Mono raises Closing again, so
+        ' the program is ended by disposing Home, its main form.
+        Dim home As frmHome = objHome
+        home.Invoke(New Action(AddressOf home.Dispose))
+        ui.Join(10000)
+    End Sub
+End Class
