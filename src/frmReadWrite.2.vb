@@ -230,14 +230,14 @@ Partial Public Class frmReadWrite
             issorted = False
             ' Index 0 of the home selector means lists; any other index means templates.
             If objHome.CboLstTmp.SelectedIndex = 0 Then
-                objHome.display("List")
+                objHome.display("Lists")
             Else
                 objHome.display("Template")
             End If
         Catch ex As Exception
             issorted = False
             If objHome.CboLstTmp.SelectedIndex = 0 Then
-                objHome.display("List")
+                objHome.display("Lists")
             Else
                 objHome.display("Template")
             End If

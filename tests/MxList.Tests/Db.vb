@@ -13,20 +13,41 @@ Public Module Db
         Return If(t.Rows.Count = 0, Nothing, t.Rows(0)(0))
     End Function
 
+    Public Function Column(ByVal sql As String) As Object()
+        Return Rows(sql).Rows.Cast(Of DataRow).Select(Function(r) r(0)).ToArray()
+    End Function
+
     Public Sub Exec(ByVal sql As String)
         Call New AdoceCommand(sql, con).ExecuteNonQuery()
     End Sub
 
-    ''' <summary>
-    ''' A folder "Work" (ItemCode 2) holding the list "Shopping" (ItemCode 3, LTID L1): columns
-    ''' Done, Item and Notes, two items (the second a child of the first) and one category.
-    ''' </summary>
+    ''' <summary>A folder "Work" (ItemCode 2, LTID F1) holding the list of SeedList.</summary>
     Public Sub SeedFolderWithList()
-        Exec("INSERT INTO Master VALUES(2, 'F1', 1, 'Work', 0, '', 0, '');" &
-             "INSERT INTO Master VALUES(3, 'L1', 0, 'Shopping', 2, '', 0, 'buy early');" &
-             "INSERT INTO Details VALUES('L1', 1, 0, 0); INSERT INTO Details VALUES('L1', 6, 1, 1); INSERT INTO Details VALUES('L1', 9, 2, 0);" &
-             "INSERT INTO LTValue VALUES(1, 100, 'L1', 1, 'False', 0, 0); INSERT INTO LTValue VALUES(2, 100, 'L1', 6, 'Milk', 0, 0); INSERT INTO LTValue VALUES(3, 100, 'L1', 9, '', 0, 0);" &
-             "INSERT INTO LTValue VALUES(4, 200, 'L1', 1, 'True', 1, 100); INSERT INTO LTValue VALUES(5, 200, 'L1', 6, 'Skimmed', 1, 100); INSERT INTO LTValue VALUES(6, 200, 'L1', 9, 'low fat', 1, 100);" &
+        Exec("INSERT INTO Master VALUES(2, 'F1', 1, 'Work', 0, '', 0, '')")
+        SeedList(2)
+    End Sub
+
+    ''' <summary>
+    ''' The list "Shopping" (ItemCode 3, LTID L1) with columns Done, Item, Status and Notes, the
+    ''' items Milk (100) with child Skimmed (200), and Bread (300) with child Rye (400), and one
+    ''' category.
+    ''' </summary>
+    Public Sub SeedList(ByVal parentCode As Integer)
+        Exec("INSERT INTO Master VALUES(3, 'L1', 0, 'Shopping', " & parentCode & ", '', 0, 'buy early');" &
+             "INSERT INTO Details VALUES('L1', 1, 0, 0); INSERT INTO Details VALUES('L1', 6, 1, 1);" &
+             "INSERT INTO Details VALUES('L1', 4, 2, 0); INSERT INTO Details VALUES('L1', 9, 3, 0);" &
              "INSERT INTO CategoryMaster VALUES('L1', 6, 'Dairy')")
+        Dim cols As Integer() = {1, 6, 4, 9}
+        Dim code As Integer = 1
+        ' DataID, ParentID, Ident, then the values of Done, Item, Status and Notes.
+        For Each item As String() In {New String() {"100", "0", "0", "False", "Milk", "1", ""},
+                                      New String() {"200", "100", "1", "True", "Skimmed", "2", "low fat"},
+                                      New String() {"300", "0", "0", "False", "Bread", "0", ""},
+                                      New String() {"400", "300", "1", "False", "Rye", "0", ""}}
+            For c As Integer = 0 To cols.Length - 1
+                Exec("INSERT INTO LTValue VALUES(" & code & ", " & item(0) & ", 'L1', " & cols(c) & ", '" & item(c + 3) & "', " & item(2) & ", " & item(1) & ")")
+                code += 1
+            Next
+        Next
     End Sub
 End Module

@@ -62,6 +62,35 @@ Public NotInheritable Class Running
         Settle()
     End Sub
 
+    ''' <summary>Raises an event of a control as the framework does, e.g. OnClick.</summary>
+    Public Shared Sub Raise(ByVal c As Control, ByVal handler As String)
+        GetType(Control).GetMethod(handler, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(c, New Object() {EventArgs.Empty})
+    End Sub
+
+    ''' <summary>Taps a list in Home's list tree, as a user opens it.</summary>
+    Public Sub OpenList(ByVal name As String)
+        [Do](Sub()
+                 objHome.isListEdited = True
+                 objHome.display("Lists")
+             End Sub)
+        [Do](Sub() objHome.TreeList.SelectedNode = objHome.TreeList.Nodes.Cast(Of TreeNode).First(Function(n) n.Text = name))
+        [Do](Sub() Raise(objHome.TreeList, "OnGotFocus"))
+    End Sub
+
+    ''' <summary>Taps a cell of the grid in the list screen.</summary>
+    Public Sub Tap(ByVal row As Integer, ByVal col As Integer)
+        [Do](Sub()
+                 objReadWrite.flgGrid.Select(row, col, False)
+                 Raise(objReadWrite.flgGrid, "OnClick")
+             End Sub)
+    End Sub
+
+    ''' <summary>The texts of a grid column below the header.</summary>
+    Public Function GridColumn(ByVal col As Integer) As String()
+        Dim g As C1.Win.C1FlexGrid.C1FlexGrid = objReadWrite.flgGrid
+        Return Enumerable.Range(1, g.Rows.Count - 1).Select(Function(r) Convert.ToString(g(r, col))).ToArray()
+    End Function
+
     Private Sub Settle()
         objHome.Invoke(New Action(AddressOf Application.DoEvents))
     End Sub
