@@ -12,13 +12,17 @@ Public NotInheritable Class Running
     Public Shared ReadOnly Messages As New List(Of String)
     Public Shared ReadOnly Answers As New Queue(Of String)
     Private ReadOnly ui As Thread
+    Private ReadOnly main As Form
+    ''' <summary>Whether the program had ended when Dispose returned.</summary>
+    Public Ended As Boolean
 
-    Public Sub New()
+    ''' <summary>Starts the program; a fresh install has no evaluation count yet.</summary>
+    Public Sub New(Optional ByVal freshInstall As Boolean = True)
         Dim dir As String = Path.GetDirectoryName(GetType(frmHome).Assembly.Location)
         File.Delete(Path.Combine(dir, "db_MxList1"))
         File.Copy(Path.Combine(dir, "db_MxList1.shipped"), Path.Combine(dir, "db_MxList1"))
-        ' A first start on this machine: test.runsettings gives the tests a home of their own.
-        Microsoft.Win32.Registry.CurrentUser.DeleteSubKeyTree("Software\CYVELORTech", False)
+        ' test.runsettings gives the tests a home, and so a registry, of their own.
+        If freshInstall Then Microsoft.Win32.Registry.CurrentUser.DeleteSubKeyTree("Software\CYVELORTech", False)
         Messages.Clear()
         Answers.Clear()
         For Each f As FieldInfo In GetType(frmHome).Assembly.GetType("MxList.Module3").GetFields()
@@ -29,7 +33,8 @@ Public NotInheritable Class Running
         ui.IsBackground = True
         ui.Start()
         For i As Integer = 1 To 200
-            If objHome IsNot Nothing AndAlso objHome.IsHandleCreated AndAlso Messages.Count > 0 Then Exit For
+            main = If(CType(objHome, Form), objLic)
+            If main IsNot Nothing AndAlso main.IsHandleCreated AndAlso Messages.Count > 0 Then Exit For
             Thread.Sleep(50)
         Next
         Settle()
@@ -58,7 +63,7 @@ Public NotInheritable Class Running
 
     ''' <summary>Runs a step on the program's UI thread and lets it finish its work.</summary>
     Public Sub [Do](ByVal stepToRun As Action)
-        objHome.Invoke(stepToRun)
+        main.Invoke(stepToRun)
         Settle()
     End Sub
 
@@ -92,14 +97,19 @@ Public NotInheritable Class Running
     End Function
 
     Private Sub Settle()
-        objHome.Invoke(New Action(AddressOf Application.DoEvents))
+        main.Invoke(New Action(AddressOf Application.DoEvents))
     End Sub
 
+    ''' <summary>
+    ''' Ends the program: closes the licence form, or disposes Home, its main form, since Home's
+    ''' own Closing calls Application.Exit, which under Mono raises Closing again.
+    ''' </summary>
     Public Sub Dispose() Implements IDisposable.Dispose
-        ' Home's own Closing calls Application.Exit, which under Mono raises Closing again, so
-        ' the program is ended by disposing Home, its main form.
-        Dim home As frmHome = objHome
-        home.Invoke(New Action(AddressOf home.Dispose))
-        ui.Join(10000)
+        If main Is objLic Then
+            main.Invoke(New Action(AddressOf main.Close))
+        Else
+            main.Invoke(New Action(AddressOf main.Dispose))
+        End If
+        Ended = ui.Join(10000)
     End Sub
 End Class
