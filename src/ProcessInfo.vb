@@ -1,5 +1,6 @@
 Imports System.Runtime.InteropServices
 
+<StructLayout(LayoutKind.Sequential)> _
 Public Class ProcessInfo
     ''' <summary>
     ''' Field order mirrors the process information block CreateProcess fills in: two handles first,
