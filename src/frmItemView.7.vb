@@ -263,7 +263,7 @@ Partial Public Class frmItemView
                     Dim str() As String
                     str = readFromControls()
                     If checkControls(str) = True Then newRow(str)
-                Case "next"
+                Case "Next"
                     Dim str() As String
                     str = readFromControls()
                     editRow(str)

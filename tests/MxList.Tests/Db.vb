@@ -51,3 +51,32 @@ Public Module Db
         Next
     End Sub
 End Module
+
+Public Module Seeds
+    ''' <summary>
+    ''' The list "Kit" (ItemCode 4, LTID L2) with a column of every type: Done, Priority, Flag,
+    ''' Status, Due Date, Item, Price, Quantity, Aisle (a category column, ColID 20, with the
+    ''' values Front and Back) and Notes; and one item, Tent (DataID 100).
+    ''' </summary>
+    Public Sub SeedEveryType()
+        Exec("INSERT INTO Master VALUES(4, 'L2', 0, 'Kit', 0, '', 0, '');" &
+             "INSERT INTO ColMaster VALUES(20, 'Aisle', 'Category', 0);" &
+             "INSERT INTO CategoryMaster VALUES('L2', 20, 'Front'); INSERT INTO CategoryMaster VALUES('L2', 20, 'Back')")
+        Dim cols As Integer() = {1, 2, 3, 4, 5, 6, 7, 8, 20, 9}
+        Dim values As String() = {"False", "2", "1", "0", "12/24/2026", "Tent", "99.5", "1", "Front", "big"}
+        For c As Integer = 0 To cols.Length - 1
+            Exec("INSERT INTO Details VALUES('L2', " & cols(c) & ", " & c & ", " & If(cols(c) = 6, 1, 0) & ");" &
+                 "INSERT INTO LTValue VALUES(" & (c + 1) & ", 100, 'L2', " & cols(c) & ", '" & values(c) & "', 0, 0)")
+        Next
+    End Sub
+
+    ''' <summary>A private field of a form, such as its control arrays.</summary>
+    Public Function Field(Of T)(ByVal owner As Object, ByVal name As String) As T
+        Return CType(owner.GetType().GetField(name, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(owner), T)
+    End Function
+
+    ''' <summary>Presses a toolbar button as a tap does.</summary>
+    Public Sub Press(ByVal bar As ToolBar, ByVal button As ToolBarButton)
+        GetType(ToolBar).GetMethod("OnButtonClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(bar, New Object() {New ToolBarButtonClickEventArgs(button)})
+    End Sub
+End Module
