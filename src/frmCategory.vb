@@ -190,7 +190,7 @@ Public Class frmCategory
             If Not lstCategory.SelectedIndex = -1 Then
                 previousindex = cboCategory.SelectedIndex
                 ds.Clear()
-                da = New AdoceDataAdapter("Select CategoryName from CategoryMaster where LTID='" & Replace(Trim(objReadWrite.lblLTID.Text), "'", "''") & "' and ColID=" & Val(dtcbo.Rows.Item(k).Item(1)) & " ", con)
+                da = New AdoceDataAdapter("Select CategoryName from CategoryMaster where LTID='" & Replace(Trim(objReadWrite.lblLTID.Text), "'", "''") & "' and ColID=" & Val(dtcbo.Rows.Item(cboCategory.SelectedIndex).Item(1)) & " ", con)
                 da.Fill(ds, "Values")
                 lstCategory.DataSource = ds.Tables("Values")
                 lstCategory.DisplayMember = "CategoryName"
@@ -236,7 +236,7 @@ Public Class frmCategory
                 ' Fill appends to an existing table, so it is cleared first. Otherwise values from
                 ' the earlier column would remain in the list.
                 ds.Clear()
-                da = New AdoceDataAdapter("Select CategoryName from CategoryMaster where LTID='" & Replace(Trim(objReadWrite.lblLTID.Text), "'", "''") & "' and ColID=" & Val(dtcbo.Rows.Item(k).Item(1)) & " ", con)
+                da = New AdoceDataAdapter("Select CategoryName from CategoryMaster where LTID='" & Replace(Trim(objReadWrite.lblLTID.Text), "'", "''") & "' and ColID=" & Val(dtcbo.Rows.Item(cboCategory.SelectedIndex).Item(1)) & " ", con)
                 da.Fill(ds, "Values")
                 lstCategory.DataSource = ds.Tables("Values")
                 lstCategory.DisplayMember = "CategoryName"
