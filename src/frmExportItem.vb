@@ -318,18 +318,18 @@ Public Class frmExportItem
                 rec.Open("Select * from LTVALUE", con, LockType.Optimistic)
                 For j = 0 To dtNMaster.Rows.Count - 1
                     ' Starting at 4 skips the first four grid columns, which are not copied as
-                    ' values. Grid column intI maps to entry intI - 4 of strColID and strType, so
-                    ' column 4 uses entry 0.
+                    ' values. A kept column is found by name in dtGrid, whose column n maps to
+                    ' entry n - 4 of strColID and strType, so column 4 uses entry 0.
                     For intI = 4 To dtNMaster.Columns.Count - 1
                         rec.AddNew()
                         rec.Fields("ItemCode").Value = k
                         rec.Fields("DataID").Value = Val(dtNMaster.Rows(j)("NodeID"))
                         rec.Fields("LTID").Value = strNewLTID
-                        rec.Fields("ColID").Value = Val(Split(objReadWrite.strColID, ",")(intI - 4))
+                        rec.Fields("ColID").Value = Val(Split(objReadWrite.strColID, ",")(objReadWrite.dtGrid.Columns(dtNMaster.Columns(intI).ColumnName).Ordinal - 4))
                         ' An empty cell gets the default value for that column's type rather than
                         ' being stored as null.
                         If IsDBNull(dtNMaster.Rows(j).Item(intI)) Then
-                            rec.Fields("Value").Value = DefaultValue(Split(objReadWrite.strType, ",")(intI - 4))
+                            rec.Fields("Value").Value = DefaultValue(Split(objReadWrite.strType, ",")(objReadWrite.dtGrid.Columns(dtNMaster.Columns(intI).ColumnName).Ordinal - 4))
                         Else
                             rec.Fields("Value").Value = CType(dtNMaster.Rows(j).Item(intI), String)
                         End If
