@@ -1,0 +1,45 @@
+''' <summary>Job 24: the note view shows and saves the note of each item.</summary>
+Public Class NoteViewTests
+    Implements IDisposable
+    Private ReadOnly app As New Running
+
+    Public Sub New()
+        SeedList(0)
+        Exec("update LTValue set Value='fresh' where DataID=300 and ColID=9")
+        app.OpenList("Shopping")
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        app.Dispose()
+    End Sub
+
+    Private Function Note(ByVal dataId As Integer) As Object
+        Return Scalar("select Value from LTValue where DataID=" & dataId & " and ColID=9")
+    End Function
+
+    <Fact>
+    Public Sub PreviousNextAndNewSaveTheNotes()
+        app.Do(Sub() objReadWrite.CboViews.SelectedIndex = 3)
+        Dim nv As frmNoteView = objNoteView
+        Assert.Equal("", nv.txtNote.Text)
+        app.Do(Sub() nv.txtNote.Text = "whole")
+        Press(nv.ToolBar1, nv.ToolBarButton3)
+        Assert.Equal("fresh", nv.txtNote.Text)
+        Assert.Equal("whole", Note(100))
+        app.Do(Sub() nv.txtNote.Text = "sliced")
+        Press(nv.ToolBar1, nv.ToolBarButton2)
+        Assert.Equal("whole", nv.txtNote.Text)
+        Assert.Equal("sliced", Note(300))
+
+        ' New empties the box; the next New saves its text as a new item, and a blank one
+        ' is not saved.
+        Press(objReadWrite.ToolBar1, objReadWrite.ToolBarButton2)
+        Assert.Equal("", nv.txtNote.Text)
+        app.Do(Sub() nv.txtNote.Text = "tent pegs")
+        Press(objReadWrite.ToolBar1, objReadWrite.ToolBarButton2)
+        Dim id As Object = Scalar("select DataID from LTValue where Value='tent pegs'")
+        Assert.Equal(4L, Scalar("select count(*) from LTValue where DataID=" & id))
+        Press(objReadWrite.ToolBar1, objReadWrite.ToolBarButton2)
+        Assert.Equal(20L, Scalar("select count(*) from LTValue"))
+    End Sub
+End Class
