@@ -26,7 +26,7 @@ Partial Class frmLicense
            Me.txtserialz.Size = New System.Drawing.Size(224, 42)
            Me.txtserialz.WordWrap = False
            Me.cmdClose.Location = New System.Drawing.Point(84, 150)
-           Me.cmdClose.Size = New System.Drawing.Size(60, 20)
+           Me.cmdClose.Size = New System.Drawing.Size(60, 24)
            Me.cmdClose.Text = "Close"
            Me.ClientSize = New System.Drawing.Size(234, 189)
            Me.Controls.Add(Me.cmdClose)
