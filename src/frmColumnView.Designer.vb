@@ -163,6 +163,7 @@ Partial Class frmColumnView
         '
         'ToolBar1
         '
+        Me.ToolBar1.Dock = System.Windows.Forms.DockStyle.Bottom
         Me.ToolBar1.Buttons.Add(Me.ToolBarButton1)
         Me.ToolBar1.Buttons.Add(Me.ToolBarButton2)
         Me.ToolBar1.Buttons.Add(Me.ToolBarButton3)

@@ -147,6 +147,7 @@ Partial Public Class frmItemView
         Me.Labelidnt.Location = New System.Drawing.Point(78, 8)
         Me.Labelidnt.Size = New System.Drawing.Size(40, 16)
         Me.Labelidnt.Text = "Indent"
+        Me.ToolBar1.Dock = System.Windows.Forms.DockStyle.Bottom
         Me.ToolBar1.Buttons.Add(Me.ToolBarButton1)
         Me.ToolBar1.Buttons.Add(Me.ToolBarButton2)
         Me.ToolBar1.Buttons.Add(Me.ToolBarButton3)

@@ -53,6 +53,7 @@ Partial Public Class frmNoteView
         Me.txtNote.Multiline = True
         Me.txtNote.Size = New System.Drawing.Size(233, 128)
         Me.txtNote.Text = ""
+        Me.ToolBar1.Dock = System.Windows.Forms.DockStyle.Bottom
         Me.ToolBar1.Buttons.Add(Me.ToolBarButton1)
         Me.ToolBar1.Buttons.Add(Me.ToolBarButton2)
         Me.ToolBar1.Buttons.Add(Me.ToolBarButton3)

@@ -143,6 +143,7 @@ Partial Public Class frmReadWrite
         Me.MenuItem12.Text = "Export items to new list"
         Me.MenuItem13.Text = "Help"
         Me.MenuItem14.Text = "About MxList"
+        Me.ToolBar1.Dock = System.Windows.Forms.DockStyle.Bottom
         Me.ToolBar1.Buttons.Add(Me.ToolBarButton1)
         Me.ToolBar1.Buttons.Add(Me.ToolBarButton2)
         Me.ToolBar1.Buttons.Add(Me.ToolBarButton3)
