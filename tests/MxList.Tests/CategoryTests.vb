@@ -48,7 +48,7 @@ Public Class CategoryTests
 
     <Fact>
     Public Sub EditValuesFromTheItemView()
-        Press(objReadWrite.ToolBar1, objReadWrite.ToolBarButton3)
+        app.Press(objReadWrite.ToolBar1, objReadWrite.ToolBarButton3)
         Dim iv As frmItemView = objItemView
         Dim aisle As ComboBox = Field(Of ComboBox())(iv, "cbo")(8)
         app.Do(Sub() Running.Raise(aisle, "OnGotFocus"))

@@ -23,7 +23,7 @@ Public Class ColumnViewTests
         Assert.Equal({"Done", "Item", "Status", "Priority", "Flag", "Due Date", "Price", "Quantity"}, Names())
         Assert.Equal(3, cv.lstCollumn.CheckedItems.Count)
 
-        Press(cv.ToolBar1, cv.ToolBarButton2)
+        app.Press(cv.ToolBar1, cv.ToolBarButton2)
         app.Do(Sub() cv.cmdNewCollumOK.PerformClick())
         Assert.Equal("First Enter the column name", Running.Messages.Last())
         app.Do(Sub()
@@ -50,7 +50,7 @@ Public Class ColumnViewTests
         Assert.Equal(New Object() {1L, 4L, 6L, 3L, brand, 9L}, Column("select ColID from Details where LTID='L1' order by OrderNo"))
         Assert.Equal({"Done", "Status", "Item", "Flag", "Brand"}, {4, 5, 6, 7, 8}.Select(Function(c) CStr(objReadWrite.flgGrid(0, c))).ToArray())
         ' The values follow when the list is saved.
-        Press(objReadWrite.ToolBar1, objReadWrite.ToolBarButton1)
+        app.Press(objReadWrite.ToolBar1, objReadWrite.ToolBarButton1)
         Assert.Equal(New Object() {"0", "0"}, Column("select Value from LTValue where LTID='L1' and DataID=100 and ColID in (3, " & brand & ") order by ColID"))
     End Sub
 End Class

@@ -75,8 +75,4 @@ Public Module Seeds
         Return CType(owner.GetType().GetField(name, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(owner), T)
     End Function
 
-    ''' <summary>Presses a toolbar button as a tap does.</summary>
-    Public Sub Press(ByVal bar As ToolBar, ByVal button As ToolBarButton)
-        GetType(ToolBar).GetMethod("OnButtonClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(bar, New Object() {New ToolBarButtonClickEventArgs(button)})
-    End Sub
 End Module

@@ -46,7 +46,7 @@ Public Class ExportTests
 
         ' Saving the list then reloads Home's lists tree.
         app.Do(Sub() objHome.isListEdited = True)
-        Press(objReadWrite.ToolBar1, objReadWrite.ToolBarButton1)
+        app.Press(objReadWrite.ToolBar1, objReadWrite.ToolBarButton1)
         Assert.False(objHome.isListEdited)
         Assert.Equal({"Shopping", "Export"}, objHome.TreeList.Nodes.Cast(Of TreeNode).Select(Function(n) n.Text).ToArray())
     End Sub

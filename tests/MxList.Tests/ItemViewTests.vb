@@ -18,7 +18,7 @@ Public Class ItemViewTests
     <Fact>
     Public Sub EditShowsEveryTypeAndDoneSavesIt()
         app.OpenList("Kit")
-        Press(objReadWrite.ToolBar1, objReadWrite.ToolBarButton3)
+        app.Press(objReadWrite.ToolBar1, objReadWrite.ToolBarButton3)
         Dim iv As frmItemView = objItemView
         Assert.True(Field(Of CheckBox())(iv, "chkBox")(3).ThreeState)
         Assert.Equal("2", Field(Of TextBox())(iv, "txtBoxN")(1).Text)
@@ -34,7 +34,7 @@ Public Class ItemViewTests
                    Field(Of TextBox())(iv, "txtBox")(5).Text = "Tarp"
                    Field(Of TextBox())(iv, "txtBoxN")(6).Text = "10"
                End Sub)
-        Press(iv.ToolBar1, iv.ToolBarButton1)
+        app.Press(iv.ToolBar1, iv.ToolBarButton1)
         Assert.Equal(New Object() {"True", "2", "1", "1", "12/24/2026", "Tarp", "10", "1", "Front", "big"}, Values(100))
         Assert.Equal({"Tarp"}, app.GridColumn(9))
     End Sub
@@ -42,7 +42,7 @@ Public Class ItemViewTests
     <Fact>
     Public Sub NewItemThroughTheItemViewAndIndent()
         app.OpenList("Kit")
-        Press(objReadWrite.ToolBar1, objReadWrite.ToolBarButton2)
+        app.Press(objReadWrite.ToolBar1, objReadWrite.ToolBarButton2)
         Dim iv As frmItemView = objItemView
         Assert.Equal("New", objReadWrite.calledFrom)
         app.Do(Sub()
@@ -53,14 +53,14 @@ Public Class ItemViewTests
         Assert.Equal("1", iv.txtIndent.Text)
         app.Do(Sub() iv.cmdDecreaseIndent.PerformClick())
         ' New saves the item and empties the controls for the next one.
-        Press(iv.ToolBar1, iv.ToolBarButton2)
+        app.Press(iv.ToolBar1, iv.ToolBarButton2)
         Assert.Equal("", Field(Of TextBox())(iv, "txtBox")(5).Text)
         Dim id As Object = Scalar("select DataID from LTValue where LTID='L2' and Value='Pegs'")
         Assert.Equal(New Object() {"False", "0", "0", "0", Values(id)(4), "Pegs", "0", "24", "", ""}, Values(id))
 
         ' Cancel leaves without saving.
         app.Do(Sub() Field(Of TextBox())(iv, "txtBox")(5).Text = "Mallet")
-        Press(iv.ToolBar1, iv.ToolBarButton3)
+        app.Press(iv.ToolBar1, iv.ToolBarButton3)
         Assert.Equal(0L, Scalar("select count(*) from LTValue where Value='Mallet'"))
         Assert.Equal({"Tent", "Pegs"}, app.GridColumn(9))
     End Sub
@@ -69,18 +69,18 @@ Public Class ItemViewTests
     Public Sub PreviousAndNextSaveTheShownItem()
         Exec("INSERT INTO LTValue SELECT ItemCode + 100, 200, LTID, ColID, CASE WHEN ColID = 6 THEN 'Stove' ELSE Value END, Ident, ParentID FROM LTValue WHERE DataID = 100")
         app.OpenList("Kit")
-        Press(objReadWrite.ToolBar1, objReadWrite.ToolBarButton3)
+        app.Press(objReadWrite.ToolBar1, objReadWrite.ToolBarButton3)
         Dim iv As frmItemView = objItemView
         Dim item As TextBox = Field(Of TextBox())(iv, "txtBox")(5)
-        Press(iv.ToolBar1, iv.ToolBarButton5)
+        app.Press(iv.ToolBar1, iv.ToolBarButton5)
         Assert.Equal("Stove", item.Text)
         app.Do(Sub() item.Text = "Gas stove")
-        Press(iv.ToolBar1, iv.ToolBarButton4)
+        app.Press(iv.ToolBar1, iv.ToolBarButton4)
         Assert.Equal("Tent", item.Text)
         Assert.Equal("Gas stove", Scalar("select Value from LTValue where DataID=200 and ColID=6"))
 
         ' After Next, switching the view saves the edit too.
-        Press(iv.ToolBar1, iv.ToolBarButton5)
+        app.Press(iv.ToolBar1, iv.ToolBarButton5)
         app.Do(Sub() item.Text = "Camp stove")
         app.Do(Sub() iv.CboViews.SelectedIndex = 0)
         Assert.Equal("Camp stove", Scalar("select Value from LTValue where DataID=200 and ColID=6"))

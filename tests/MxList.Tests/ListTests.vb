@@ -11,10 +11,6 @@ Public Class ListTests
         app.Dispose()
     End Sub
 
-    Private Sub Toolbar(ByVal button As ToolBarButton)
-        app.Do(Sub() objReadWrite.ToolBar1_ButtonClick(objReadWrite.ToolBar1, New ToolBarButtonClickEventArgs(button)))
-    End Sub
-
     <Fact>
     Public Sub OpenShowsTheColumnsAndTopLevelItems()
         app.OpenList("Shopping")
@@ -99,12 +95,12 @@ Public Class ListTests
         app.OpenList("Shopping")
         app.Tap(2, 5)
         Running.Answers.Enqueue("No")
-        Toolbar(objReadWrite.ToolBarButton4)
+        app.Press(objReadWrite.ToolBar1, objReadWrite.ToolBarButton4)
         Assert.Equal(4L, Scalar("select count(*) from LTValue where DataID=300"))
 
         ' Bread's child goes under Milk, the item shown above it.
         Running.Answers.Enqueue("Yes")
-        Toolbar(objReadWrite.ToolBarButton4)
+        app.Press(objReadWrite.ToolBar1, objReadWrite.ToolBarButton4)
         Assert.Equal(0L, Scalar("select count(*) from LTValue where DataID=300"))
         Assert.Equal(New Object() {100L}, Rows("select distinct ParentID from LTValue where DataID=400").Rows.Cast(Of DataRow).Select(Function(r) r(0)).ToArray())
         Assert.Equal({"Milk"}, app.GridColumn(5))
@@ -112,7 +108,7 @@ Public Class ListTests
         ' The first item has none above it, so its children go to its own level.
         Running.Answers.Enqueue("Yes")
         app.Do(Sub() objReadWrite.tableRowIndex = 0)
-        Toolbar(objReadWrite.ToolBarButton4)
+        app.Press(objReadWrite.ToolBar1, objReadWrite.ToolBarButton4)
         Assert.Equal(New Object() {0L}, Rows("select distinct ParentID from LTValue where DataID in (200, 400)").Rows.Cast(Of DataRow).Select(Function(r) r(0)).ToArray())
         Assert.Equal({"Skimmed", "Rye"}, app.GridColumn(5).OrderByDescending(Function(s) s).ToArray())
     End Sub
@@ -165,7 +161,7 @@ Public Class ListTests
         app.Tap(2, 5)
         app.Do(Sub() objReadWrite.MenuItem4.PerformClick())
         app.Do(Sub() objReadWrite.dtGrid.Select("NodeID=200")(0)("Item") = "Oat")
-        Toolbar(objReadWrite.ToolBarButton1)
+        app.Press(objReadWrite.ToolBar1, objReadWrite.ToolBarButton1)
         Assert.Equal(20L, Scalar("select count(*) from LTValue where LTID='L1'"))
         Assert.Equal("Oat", Scalar("select Value from LTValue where LTID='L1' and DataID=200 and ColID=6"))
         Assert.Equal(New Object() {True}, Column("select IsDefault from Details where LTID='L1' and ColID=6"))

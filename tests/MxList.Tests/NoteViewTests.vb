@@ -23,23 +23,23 @@ Public Class NoteViewTests
         Dim nv As frmNoteView = objNoteView
         Assert.Equal("", nv.txtNote.Text)
         app.Do(Sub() nv.txtNote.Text = "whole")
-        Press(nv.ToolBar1, nv.ToolBarButton3)
+        app.Press(nv.ToolBar1, nv.ToolBarButton3)
         Assert.Equal("fresh", nv.txtNote.Text)
         Assert.Equal("whole", Note(100))
         app.Do(Sub() nv.txtNote.Text = "sliced")
-        Press(nv.ToolBar1, nv.ToolBarButton2)
+        app.Press(nv.ToolBar1, nv.ToolBarButton2)
         Assert.Equal("whole", nv.txtNote.Text)
         Assert.Equal("sliced", Note(300))
 
         ' New empties the box; the next New saves its text as a new item, and a blank one
         ' is not saved.
-        Press(objReadWrite.ToolBar1, objReadWrite.ToolBarButton2)
+        app.Press(objReadWrite.ToolBar1, objReadWrite.ToolBarButton2)
         Assert.Equal("", nv.txtNote.Text)
         app.Do(Sub() nv.txtNote.Text = "tent pegs")
-        Press(objReadWrite.ToolBar1, objReadWrite.ToolBarButton2)
+        app.Press(objReadWrite.ToolBar1, objReadWrite.ToolBarButton2)
         Dim id As Object = Scalar("select DataID from LTValue where Value='tent pegs'")
         Assert.Equal(4L, Scalar("select count(*) from LTValue where DataID=" & id))
-        Press(objReadWrite.ToolBar1, objReadWrite.ToolBarButton2)
+        app.Press(objReadWrite.ToolBar1, objReadWrite.ToolBarButton2)
         Assert.Equal(20L, Scalar("select count(*) from LTValue"))
     End Sub
 End Class

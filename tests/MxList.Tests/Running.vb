@@ -82,6 +82,11 @@ Public NotInheritable Class Running
         [Do](Sub() Raise(objHome.TreeList, "OnGotFocus"))
     End Sub
 
+    ''' <summary>Presses a toolbar button as a tap does.</summary>
+    Public Sub Press(ByVal bar As ToolBar, ByVal button As ToolBarButton)
+        [Do](Sub() GetType(ToolBar).GetMethod("OnButtonClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(bar, New Object() {New ToolBarButtonClickEventArgs(button)}))
+    End Sub
+
     ''' <summary>Taps a cell of the grid in the list screen.</summary>
     Public Sub Tap(ByVal row As Integer, ByVal col As Integer)
         [Do](Sub()

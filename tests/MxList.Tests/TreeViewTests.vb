@@ -44,7 +44,7 @@ Public Class TreeViewTests
         Assert.Equal(1, items.Nodes.Count)
 
         app.Do(Sub() items.Nodes(0).Checked = True)
-        Press(objTreeView.ToolBar1, objTreeView.ToolBarButton1)
+        app.Press(objTreeView.ToolBar1, objTreeView.ToolBarButton1)
         Assert.Equal("True", Scalar("select Value from LTValue where DataID=100 and ColID=1"))
     End Sub
 End Class
