@@ -15,13 +15,6 @@ Public Class HomeTests
                End Sub)
     End Sub
 
-    Private Sub ShowLists()
-        app.Do(Sub()
-                   objHome.isListEdited = True
-                   objHome.display("Lists")
-               End Sub)
-    End Sub
-
     Private Function Node(ByVal tree As TreeView, ByVal text As String) As TreeNode
         Dim found As TreeNode = Nothing
         app.Do(Sub() found = Find(tree.Nodes, text))
@@ -51,7 +44,7 @@ Public Class HomeTests
     <Fact>
     Public Sub BrowseLoadsRootsAndAFoldersChildrenWhenSelected()
         SeedFolderWithList()
-        ShowLists()
+        app.ShowLists()
         Assert.Equal(New String() {"Work"}, objHome.TreeList.Nodes.Cast(Of TreeNode).Select(Function(n) n.Text).ToArray())
         Assert.Equal("2,F1,True,Work,0,", objHome.TreeList.Nodes(0).Tag)
         [Select](objHome.TreeList, "Work")
@@ -80,7 +73,7 @@ Public Class HomeTests
     <Fact>
     Public Sub RenameFolderAndList()
         SeedFolderWithList()
-        ShowLists()
+        app.ShowLists()
         [Select](objHome.TreeList, "Work")
         NameAndOk(objHome.MenuItem4, "Office")
         [Select](objHome.TreeList, "Office")
@@ -95,7 +88,7 @@ Public Class HomeTests
     Public Sub DeleteFolderTakesItsListsWithTheirRows()
         SeedFolderWithList()
         Exec("INSERT INTO Master VALUES(4, 'L2', 0, 'Other', 0, '', 0, '')")
-        ShowLists()
+        app.ShowLists()
         [Select](objHome.TreeList, "Work")
         Running.Answers.Enqueue("No")
         app.Do(Sub() objHome.MenuItem5.PerformClick())
@@ -113,7 +106,7 @@ Public Class HomeTests
     <Fact>
     Public Sub DuplicateListCopiesDetailsValuesAndCategories()
         SeedFolderWithList()
-        ShowLists()
+        app.ShowLists()
         [Select](objHome.TreeList, "Work")
         [Select](objHome.TreeList, "Shopping")
         NameAndOk(objHome.MenuItem6, "Shopping 2")
@@ -127,7 +120,7 @@ Public Class HomeTests
     <Fact>
     Public Sub ListNoteIsShownAndSaved()
         SeedFolderWithList()
-        ShowLists()
+        app.ShowLists()
         [Select](objHome.TreeList, "Work")
         [Select](objHome.TreeList, "Shopping")
         app.Do(Sub() objHome.MenuItem11.PerformClick())
@@ -143,7 +136,7 @@ Public Class HomeTests
     <Fact>
     Public Sub SetPasswordChecksItsTwoEntries()
         SeedFolderWithList()
-        ShowLists()
+        app.ShowLists()
         [Select](objHome.TreeList, "Work")
         [Select](objHome.TreeList, "Shopping")
         app.Do(Sub() objHome.MenuItem12.PerformClick())

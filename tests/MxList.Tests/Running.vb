@@ -72,12 +72,17 @@ Public NotInheritable Class Running
         GetType(Control).GetMethod(handler, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(c, New Object() {EventArgs.Empty})
     End Sub
 
-    ''' <summary>Taps a list in Home's list tree, as a user opens it.</summary>
-    Public Sub OpenList(ByVal name As String)
+    ''' <summary>Reloads Home's list tree from the database.</summary>
+    Public Sub ShowLists()
         [Do](Sub()
                  objHome.isListEdited = True
                  objHome.display("Lists")
              End Sub)
+    End Sub
+
+    ''' <summary>Taps a list in Home's list tree, as a user opens it.</summary>
+    Public Sub OpenList(ByVal name As String)
+        ShowLists()
         [Do](Sub() objHome.TreeList.SelectedNode = objHome.TreeList.Nodes.Cast(Of TreeNode).First(Function(n) n.Text = name))
         [Do](Sub() Raise(objHome.TreeList, "OnGotFocus"))
     End Sub
