@@ -219,8 +219,8 @@ dataid:
                     drOther.Item("ID") = parentID
                     For Each drItem As DataRow In objReadWrite.dtGrid.Select("NodeID=" + parentID.ToString + " ")
                         ' The entry is numbered one past the current count. With 2 entries it
-                        ' reads "3. " followed by column 4 of the parent row.
-                        drOther.Item("Name") = Val(objReadWrite.dtCombo.Rows.Count + 1) & ". " & CStr(drItem.Item(4))
+                        ' reads "3. " followed by the parent's tree-column text, as in the list screen.
+                        drOther.Item("Name") = Val(objReadWrite.dtCombo.Rows.Count + 1) & ". " & CStr(drItem.Item(If(objReadWrite.ColTree <> -1, objReadWrite.ColTree, 4)))
                     Next
                     objReadWrite.dtCombo.Rows.Add(drOther)
                 Else

@@ -546,7 +546,7 @@ Partial Public Class frmItemView
                 ' nothing is shown, but calledFrom is still set.
                 If objReadWrite.tableRowIndex > 0 Then
                     objReadWrite.tableRowIndex -= 1
-                    readValues = objReadWrite.readValue(objReadWrite.dtGrid, objReadWrite.tableRowIndex)
+                    readValues = objReadWrite.readValue(objReadWrite.dtShowGrid, objReadWrite.tableRowIndex)
                     showValues(readValues)
                 End If
                 objReadWrite.calledFrom = "Previous"
@@ -556,9 +556,9 @@ Partial Public Class frmItemView
                 readValues = readFromControls()
                 checkCalledFrom()
                 ' Example: with 5 rows, Next works up to index 3 → 4 and then stops at 4.
-                If objReadWrite.tableRowIndex < objReadWrite.dtGrid.Rows.Count - 1 Then
+                If objReadWrite.tableRowIndex < objReadWrite.dtShowGrid.Rows.Count - 1 Then
                     objReadWrite.tableRowIndex += 1
-                    readValues = objReadWrite.readValue(objReadWrite.dtGrid, objReadWrite.tableRowIndex)
+                    readValues = objReadWrite.readValue(objReadWrite.dtShowGrid, objReadWrite.tableRowIndex)
                     showValues(readValues)
                 End If
                 objReadWrite.calledFrom = "Next"

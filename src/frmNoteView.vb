@@ -136,7 +136,7 @@ Partial Public Class frmNoteView
                     If objReadWrite.tableRowIndex > 0 Then
                         objReadWrite.tableRowIndex -= 1
                         parentID = Val(objReadWrite.dtShowGrid.Rows(objReadWrite.tableRowIndex).Item(0))
-                        txtNote.Text = objReadWrite.dtGrid.Rows(objReadWrite.tableRowIndex).Item(objReadWrite.dtGrid.Columns.Count - 1)
+                        txtNote.Text = objReadWrite.dtShowGrid.Rows(objReadWrite.tableRowIndex).Item(objReadWrite.dtGrid.Columns.Count - 1)
                     End If
                 Else
                     If objReadWrite.treeTableRowIndex > 0 Then

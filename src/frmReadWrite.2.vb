@@ -20,7 +20,7 @@ Partial Public Class frmReadWrite
             ' Clone copies columns only; the rows are imported below.
             dtShowGrid = dtGrid.Clone
             dtShowGrid.AcceptChanges()
-            For Each dr In dtGrid.Select
+            For Each dr In dtGrid.Rows
                 ' Column 0 is ParentID and column 1 is NodeID, so this keeps only the direct
                 ' children of nodeid.
                 If dr(0) = nodeid Then
@@ -263,10 +263,9 @@ Partial Public Class frmReadWrite
                             dr("Ident") = Val(dr1("Ident")) + 1
                         Next
                     Else
+                        ' Beside the items shown, the new item takes their Ident.
                         dr("ParentID") = parentID
-                        For Each dr1 In dtGrid.Select("NodeID=" & parentID & " ")
-                            dr("Ident") = Val(dr1("Ident"))
-                        Next
+                        dr("Ident") = dtShowGrid.Rows(0)("Ident")
                     End If
                 End If
 

@@ -508,7 +508,7 @@ Partial Public Class frmReadWrite
                     If intView = 0 Then
 
 
-                        showGrid(dtShowGrid.Rows(intI)(0))
+                        showGrid(dtShowGrid.Rows(tableRowIndex)(0))
                         If dtShowGrid.Rows.Count > 0 Then
                             selectRow(tableRowIndex + 1)
                         End If

@@ -19,6 +19,7 @@ Partial Public Class frmReadWrite
         PictureBoxViews.Image = ImageListView.Images(0)
 
         ColCheck = -1
+        ColTree = -1
 
 
         strLTID = Trim(lblLTID.Text)

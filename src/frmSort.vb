@@ -128,31 +128,11 @@ Public Class frmSort
             ' Item k maps to dtGrid column k + 3. For example, picking the first listed name
             ' (index 1) sorts column 4.
             If cboSort1.SelectedIndex <> 0 Then
-                ' Direction item 0 is "Ascending". Any other index, including -1 for no selection,
-                ' sorts descending.
-                If lstSort1.SelectedIndex = 0 Then
-                    Call sort(cboSort1.SelectedIndex + 3, True)
-                Else
-                    Call sort(cboSort1.SelectedIndex + 3, False)
-                End If
-                ' Commits the pass before the next one copies dtGrid again.
-                objReadWrite.dtGrid.AcceptChanges()
                 ' A lower level is read only when every level above it is set. If "Sort By" is
-                ' Nothing, the "Then By" choices are ignored.
+                ' Nothing, the "Then By" choices are ignored. Each pass keeps equal keys in the
+                ' order the pass before left, so the lowest level goes first and "Sort By" last.
                 If cboSort2.SelectedIndex <> 0 Then
-                    If lstSort2.SelectedIndex = 0 Then
-                        Call sort(cboSort2.SelectedIndex + 3, True)
-                    Else
-                        Call sort(cboSort2.SelectedIndex + 3, False)
-                    End If
-                    objReadWrite.dtGrid.AcceptChanges()
                     If cboSort3.SelectedIndex <> 0 Then
-                        If lstSort3.SelectedIndex = 0 Then
-                            Call sort(cboSort3.SelectedIndex + 3, True)
-                        Else
-                            Call sort(cboSort3.SelectedIndex + 3, False)
-                        End If
-                        objReadWrite.dtGrid.AcceptChanges()
                         If cboSort4.SelectedIndex <> 0 Then
                             If lstSort4.SelectedIndex = 0 Then
                                 Call sort(cboSort4.SelectedIndex + 3, True)
@@ -160,7 +140,28 @@ Public Class frmSort
                                 Call sort(cboSort4.SelectedIndex + 3, False)
                             End If
                         End If
+                        objReadWrite.dtGrid.AcceptChanges()
+                        If lstSort3.SelectedIndex = 0 Then
+                            Call sort(cboSort3.SelectedIndex + 3, True)
+                        Else
+                            Call sort(cboSort3.SelectedIndex + 3, False)
+                        End If
                     End If
+                    objReadWrite.dtGrid.AcceptChanges()
+                    If lstSort2.SelectedIndex = 0 Then
+                        Call sort(cboSort2.SelectedIndex + 3, True)
+                    Else
+                        Call sort(cboSort2.SelectedIndex + 3, False)
+                    End If
+                End If
+                ' Commits the pass before the next one copies dtGrid again.
+                objReadWrite.dtGrid.AcceptChanges()
+                ' Direction item 0 is "Ascending". Any other index, including -1 for no selection,
+                ' sorts descending.
+                If lstSort1.SelectedIndex = 0 Then
+                    Call sort(cboSort1.SelectedIndex + 3, True)
+                Else
+                    Call sort(cboSort1.SelectedIndex + 3, False)
                 End If
             End If
             objReadWrite.dtGrid.AcceptChanges()

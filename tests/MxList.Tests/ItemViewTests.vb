@@ -66,6 +66,19 @@ Public Class ItemViewTests
     End Sub
 
     <Fact>
+    Public Sub AChildIsNamedInTheNavigationByItsParentsTreeColumn()
+        app.OpenList("Kit")
+        app.Press(objReadWrite.ToolBar1, objReadWrite.ToolBarButton2)
+        Dim iv As frmItemView = objItemView
+        app.Do(Sub()
+                   Field(Of TextBox())(iv, "txtBox")(5).Text = "Pegs"
+                   iv.cmdIncreaseIndent.PerformClick()
+               End Sub)
+        app.Press(iv.ToolBar1, iv.ToolBarButton1)
+        Assert.Equal("2. Tent", objReadWrite.dtCombo.Rows(1)("Name"))
+    End Sub
+
+    <Fact>
     Public Sub PreviousAndNextSaveTheShownItem()
         Exec("INSERT INTO LTValue SELECT ItemCode + 100, 200, LTID, ColID, CASE WHEN ColID = 6 THEN 'Stove' ELSE Value END, Ident, ParentID FROM LTValue WHERE DataID = 100")
         app.OpenList("Kit")
@@ -84,5 +97,21 @@ Public Class ItemViewTests
         app.Do(Sub() item.Text = "Camp stove")
         app.Do(Sub() iv.CboViews.SelectedIndex = 0)
         Assert.Equal("Camp stove", Scalar("select Value from LTValue where DataID=200 and ColID=6"))
+
+        ' Inside a level, Next stops at the last item shown there and keeps its edit.
+        app.Do(Sub() objHome.previousList = "")
+        app.Press(objReadWrite.ToolBar1, objReadWrite.ToolBarButton1)
+        Exec("update LTValue set ParentID=100, Ident=1 where DataID=200;" &
+             "INSERT INTO LTValue SELECT ItemCode, 300, LTID, ColID, CASE WHEN ColID = 6 THEN 'Rope' ELSE Value END, Ident, ParentID FROM LTValue WHERE DataID = 100")
+        app.OpenList("Kit")
+        app.Tap(1, 3)
+        app.Press(objReadWrite.ToolBar1, objReadWrite.ToolBarButton3)
+        iv = objItemView
+        item = Field(Of TextBox())(iv, "txtBox")(5)
+        app.Do(Sub() item.Text = "Stove")
+        app.Press(iv.ToolBar1, iv.ToolBarButton5)
+        app.Do(Sub() item.Text = "Gas stove")
+        app.Press(iv.ToolBar1, iv.ToolBarButton1)
+        Assert.Equal("Gas stove", Scalar("select Value from LTValue where DataID=200 and ColID=6"))
     End Sub
 End Class

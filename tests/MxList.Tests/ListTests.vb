@@ -70,8 +70,11 @@ Public Class ListTests
 
     <Fact>
     Public Sub TreeModeNeedsATextColumn()
-        Exec("delete from Details where LTID='L1' and ColID=6")
+        ' A list opened before, with a text column, does not lend it its tree column.
+        Exec("INSERT INTO Master VALUES(5, 'L3', 0, 'Ticks', 0, '', 0, ''); INSERT INTO Details VALUES('L3', 1, 0, 0); INSERT INTO Details VALUES('L3', 9, 1, 0)")
         app.OpenList("Shopping")
+        app.Press(objReadWrite.ToolBar1, objReadWrite.ToolBarButton1)
+        app.OpenList("Ticks")
         app.Do(Sub() objReadWrite.PictureBoxViews_Click(Nothing, EventArgs.Empty))
         Assert.Equal("This view in not permissible for this list", Running.Messages.Last())
         Assert.Equal(0S, objReadWrite.intView)
@@ -84,6 +87,13 @@ Public Class ListTests
         app.Do(Sub() objReadWrite.MenuItem4.PerformClick())
         Assert.Equal({"Milk", "Bread", "Bread"}, app.GridColumn(5))
         Assert.Equal(New Object() {"False", "Bread", "0", ""}, Column("select Value from LTValue where LTID='L1' and DataID=401 order by ItemCode"))
+
+        ' Inside a level, the copy shows beside its original.
+        app.Tap(1, 3)
+        app.Tap(1, 5)
+        app.Do(Sub() objReadWrite.MenuItem4.PerformClick())
+        Assert.Equal({"Skimmed", "Skimmed"}, app.GridColumn(5))
+        Assert.True(objReadWrite.pnlGrid.Enabled)
 
         app.Do(Sub() objReadWrite.CboViews.SelectedIndex = 1)
         app.Do(Sub() objReadWrite.MenuItem4.PerformClick())
@@ -113,26 +123,40 @@ Public Class ListTests
         Assert.Equal({"Skimmed", "Rye"}, app.GridColumn(5).OrderByDescending(Function(s) s).ToArray())
     End Sub
 
-    <Fact>
-    Public Sub SortByThenByAndClear()
+    ''' <summary>Bread is done, and Eggs (500) is a third item at the top.</summary>
+    Private Sub SeedEggsAndBreadDone()
+        Exec("update LTValue set Value='True' where DataID=300 and ColID=1;" &
+             "INSERT INTO LTValue SELECT ItemCode + 100, 500, LTID, ColID, CASE WHEN ColID = 6 THEN 'Eggs' ELSE Value END, Ident, ParentID FROM LTValue WHERE DataID = 100")
         app.OpenList("Shopping")
         app.Do(Sub() objReadWrite.MenuItem8.PerformClick())
+    End Sub
+
+    <Fact>
+    Public Sub SortByLeadsThenByBreaksItsTiesAndClear()
+        SeedEggsAndBreadDone()
         app.Do(Sub()
-                   objSort.cboSort1.SelectedIndex = 2
-                   objSort.cmdSortOK.PerformClick()
-               End Sub)
-        Assert.Equal({"Bread", "Milk"}, app.GridColumn(5))
-        ' Each level sorts what the level above left, keeping equal keys in order.
-        app.Do(Sub()
-                   objSort.cboSort1.SelectedIndex = 2
+                   objSort.cboSort1.SelectedIndex = 1
                    objSort.cboSort2.SelectedIndex = 2
-                   objSort.lstSort2.SelectedIndex = 1
                    objSort.cmdSortOK.PerformClick()
                End Sub)
-        Assert.Equal({"Milk", "Bread"}, app.GridColumn(5))
+        Assert.Equal({"Eggs", "Milk", "Bread"}, app.GridColumn(5))
         app.Do(Sub() objSort.cmdSortClear.PerformClick())
-        Assert.Equal({"Milk", "Bread"}, app.GridColumn(5))
-        Assert.Equal(New Object() {100L, 200L, 300L, 400L}, objReadWrite.dtGrid.Rows.Cast(Of DataRow).Select(Function(r) r(1)).ToArray())
+        Assert.Equal({"Milk", "Bread", "Eggs"}, app.GridColumn(5))
+        Assert.Equal(New Object() {100L, 200L, 300L, 400L, 500L}, objReadWrite.dtGrid.Rows.Cast(Of DataRow).Select(Function(r) r(1)).ToArray())
+    End Sub
+
+    <Fact>
+    Public Sub ASortStaysAfterVisitingChildren()
+        SeedEggsAndBreadDone()
+        app.Do(Sub()
+                   objSort.cboSort1.SelectedIndex = 2
+                   objSort.lstSort1.SelectedIndex = 1
+                   objSort.cmdSortOK.PerformClick()
+               End Sub)
+        Assert.Equal({"Milk", "Eggs", "Bread"}, app.GridColumn(5))
+        app.Tap(1, 3)
+        app.Do(Sub() objReadWrite.cboNavigation.SelectedIndex = 0)
+        Assert.Equal({"Milk", "Eggs", "Bread"}, app.GridColumn(5))
     End Sub
 
     <Fact>

@@ -41,5 +41,23 @@ Public Class NoteViewTests
         Assert.Equal(4L, Scalar("select count(*) from LTValue where DataID=" & id))
         app.Press(objReadWrite.ToolBar1, objReadWrite.ToolBarButton2)
         Assert.Equal(20L, Scalar("select count(*) from LTValue"))
+        ' Beside the top-level items, the new item is one of them.
+        app.Press(nv.ToolBar1, nv.ToolBarButton1)
+        Assert.Equal(New Object() {"0|0"}, Column("select distinct Ident || '|' || ParentID from LTValue where DataID=" & id))
+    End Sub
+
+    <Fact>
+    Public Sub PreviousInsideALevelShowsTheNoteOfTheItemThere()
+        app.Do(Sub() objHome.previousList = "")
+        app.Press(objReadWrite.ToolBar1, objReadWrite.ToolBarButton1)
+        Exec("INSERT INTO LTValue SELECT ItemCode + 100, 250, LTID, ColID, CASE ColID WHEN 6 THEN 'Whole' WHEN 9 THEN 'creamy' ELSE Value END, Ident, ParentID FROM LTValue WHERE DataID = 200")
+        app.OpenList("Shopping")
+        app.Tap(1, 3)
+        app.Do(Sub() objReadWrite.CboViews.SelectedIndex = 3)
+        Dim nv As frmNoteView = objNoteView
+        app.Press(nv.ToolBar1, nv.ToolBarButton3)
+        Assert.Equal("creamy", nv.txtNote.Text)
+        app.Press(nv.ToolBar1, nv.ToolBarButton2)
+        Assert.Equal("low fat", nv.txtNote.Text)
     End Sub
 End Class

@@ -26,7 +26,7 @@ Public NotInheritable Class Running
         Messages.Clear()
         Answers.Clear()
         For Each f As FieldInfo In GetType(frmHome).Assembly.GetType("MxList.Module3").GetFields()
-            If GetType(Form).IsAssignableFrom(f.FieldType) Then f.SetValue(Nothing, Nothing)
+            f.SetValue(Nothing, If(f.FieldType.IsValueType, Activator.CreateInstance(f.FieldType), Nothing))
         Next
         ui = New Thread(AddressOf RunProgram)
         ui.SetApartmentState(ApartmentState.STA)
