@@ -380,7 +380,7 @@ Public Class frmColumnView
                     j = j + 1
 
                     If dtCol.Rows(intI)(2) <> "Image" And dtCol.Rows(intI)(2) <> "Yes/No" And dtCol.Rows(intI)(2) <> "State" Then
-                        If strTree.Length = 0 Then strTree = lstCollumn.Items(intI).Text : strTreeIsDefault = dtCol.Rows(intI)(3) Else : strTree = strTree & "," & lstCollumn.Items(intI).Text : strTreeIsDefault = strTreeIsDefault & "," & dtCol.Rows(intI)(3)
+                        If strTree.Length = 0 Then strTree = lstCollumn.Items(intI).Text : strTreeIsDefault = dtCol.Rows(intI)(3) Else strTree = strTree & "," & lstCollumn.Items(intI).Text : strTreeIsDefault = strTreeIsDefault & "," & dtCol.Rows(intI)(3)
                     End If
                     rec.Update()
                 End If
@@ -488,12 +488,12 @@ Public Class frmColumnView
                 Else
                     ' Renaming changes only the list text, not ColName in dtCol. So a renamed
                     ' column's data is found in the old grid under its previous name.
-                    If objReadWrite.dtGrid.Columns.Contains(dtCol.Rows(intI - 4)(1)) Then
+                    If objReadWrite.dtGrid.Columns.Contains(dtCol.Rows(lstCollumn.CheckedIndices(intI - 4))(1)) Then
 
 
-                        strColNAme = dtCol.Rows(intI - 4)(1)
+                        strColNAme = dtCol.Rows(lstCollumn.CheckedIndices(intI - 4))(1)
                         For k = 0 To objReadWrite.dtGrid.Rows.Count - 1
-                            dtColum.Rows(k)(intI) = objReadWrite.dtGrid.Rows(k)(CStr(dtCol.Rows(intI - 4)(1)))
+                            dtColum.Rows(k)(intI) = objReadWrite.dtGrid.Rows(k)(CStr(dtCol.Rows(lstCollumn.CheckedIndices(intI - 4))(1)))
                         Next
                     Else
                         ' Columns new to the list get the type's default value. strType holds
@@ -625,6 +625,16 @@ Again1:
                             Next
                         End If
 
+                        ' The list's category values follow the column to its new ColID.
+                        rec.Open("Select * From CategoryMaster", con, LockType.adLockOptimistic)
+                        Do While Not rec.EOF
+                            If rec.Fields("LTID").Value = Trim(objReadWrite.lblLTID.Text) And rec.Fields("ColID").Value = dtCol.Rows(lstCollumn.FocusedItem.Index)("ColID") Then
+                                rec.Fields("ColID").Value = temp
+                                rec.Update()
+                            End If
+                            rec.MoveNext()
+                        Loop
+                        rec.Close()
                         ' A renamed column gets a fresh ColID, so saveCollums registers it as a
                         ' new ColMaster row rather than changing the existing one.
                         dtCol.Rows(lstCollumn.FocusedItem.Index)("ColID") = temp

@@ -254,8 +254,8 @@ Partial Public Class frmReadWrite
       Dim cmdDelete As AdoceCommand
       If trNode.Nodes.Count > 0 Then
         ' Children are handled before their parent, so a checked subtree is deleted from the
-        ' bottom up.
-        For Each chillNode In trNode.Nodes
+        ' bottom up. The loop walks a copy, as checked children leave trNode.Nodes.
+        For Each chillNode In New ArrayList(trNode.Nodes)
           delete(chillNode)
           If chillNode.Checked Then
             trNode.Nodes.Remove(chillNode)

@@ -281,14 +281,12 @@ Partial Public Class frmReadWrite
                 If MsgBox("Do You Want To Delete The Checked Items", 4) = MsgBoxResult.Yes Then
                     disable()
                     Dim dr As TreeNode
-' Removing a node ends the For Each enumeration, so the scan restarts from the first node after
-' each removal. It stops once a full pass finds no checked node. Only top-level nodes are scanned.
-loopAg:
-                    For Each dr In objTreeView.TreeItems.Nodes
+                    ' delete() takes the checked items at every level below each top-level node;
+                    ' the scan walks a copy, as checked nodes leave the tree.
+                    For Each dr In New ArrayList(objTreeView.TreeItems.Nodes)
+                        delete(dr)
                         If dr.Checked Then
-                            delete(dr)
                             objTreeView.TreeItems.Nodes.Remove(dr)
-                            GoTo loopAg
                         End If
                     Next
                     objTreeView.TreeItems.Refresh()

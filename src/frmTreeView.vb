@@ -168,9 +168,9 @@ Public Class frmTreeView
         '   for the non special case there are some cboTree boxes that 
         '   Select some Column names to use for the tree
         '   remobe the names not selected
-        For intI = 0 To UBound(Split(objReadWrite.strType, ",")) - 2
-            ' Only type entries 0 to UBound - 2 are looked at, so the last two are never removed
-            ' here. With five types, intI runs 0 to 2.
+        For intI = 0 To UBound(Split(objReadWrite.strType, ",")) - 1
+            ' Every type entry but the last, Notes, is looked at. With five types, intI runs 0 to
+            ' 3.
             If Split(objReadWrite.strType, ",")(intI) <> "Image" And Split(objReadWrite.strType, ",")(intI) <> "Yes/No" Then
                 '      transfer ColName(I) to origName for later use
                 origName = Split(objReadWrite.strColName, ",")(intI)
@@ -476,7 +476,7 @@ Public Class frmTreeView
             '   for the non special case there are some cboTree boxes that 
             '   Select some Column names to use for the tree
             '   remobe the names not selected
-            For intI = 0 To UBound(Split(objReadWrite.strType, ",")) - 2
+            For intI = 0 To UBound(Split(objReadWrite.strType, ",")) - 1
                 If Split(objReadWrite.strType, ",")(intI) <> "Image" And Split(objReadWrite.strType, ",")(intI) <> "Yes/No" Then
                     '      transfer ColName(I) to origName for later use
                     origName = Split(objReadWrite.strColName, ",")(intI)

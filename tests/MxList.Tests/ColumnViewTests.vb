@@ -3,8 +3,12 @@ Public Class ColumnViewTests
     Implements IDisposable
     Private ReadOnly app As New Running
 
+    ''' <summary>Shopping with a category column Aisle (ColID 20: Front, Back) before Notes.</summary>
     Public Sub New()
         SeedList(0)
+        Exec("INSERT INTO ColMaster VALUES(20, 'Aisle', 'Category', 0); INSERT INTO Details VALUES('L1', 20, 3, 0); update Details set OrderNo=4 where LTID='L1' and ColID=9;" &
+             "INSERT INTO LTValue SELECT ItemCode + 100, DataID, LTID, 20, 'Front', Ident, ParentID FROM LTValue WHERE ColID = 1;" &
+             "INSERT INTO CategoryMaster VALUES('L1', 20, 'Front'); INSERT INTO CategoryMaster VALUES('L1', 20, 'Back')")
         app.OpenList("Shopping")
         app.Do(Sub() objReadWrite.CboViews.SelectedIndex = 4)
     End Sub
@@ -20,8 +24,8 @@ Public Class ColumnViewTests
     <Fact>
     Public Sub AddReorderAndSaveTheColumns()
         Dim cv As frmColumnView = objColumnView
-        Assert.Equal({"Done", "Item", "Status", "Priority", "Flag", "Due Date", "Price", "Quantity"}, Names())
-        Assert.Equal(3, cv.lstCollumn.CheckedItems.Count)
+        Assert.Equal({"Done", "Item", "Status", "Aisle", "Priority", "Flag", "Due Date", "Price", "Quantity"}, Names())
+        Assert.Equal(4, cv.lstCollumn.CheckedItems.Count)
 
         app.Press(cv.ToolBar1, cv.ToolBarButton2)
         app.Do(Sub() cv.cmdNewCollumOK.PerformClick())
@@ -42,15 +46,44 @@ Public Class ColumnViewTests
         ' Status moves up above Item; Flag is ticked.
         app.Do(Sub() cv.lstCollumn.Items(2).Focused = True)
         app.Do(Sub() Running.Raise(cv.cmdUp, "OnClick"))
-        app.Do(Sub() cv.lstCollumn.Items(4).Checked = True)
+        app.Do(Sub() cv.lstCollumn.Items(5).Checked = True)
         Assert.Equal({"Done", "Status", "Item"}, Names().Take(3).ToArray())
 
         app.Do(Sub() cv.CboViews.SelectedIndex = 0)
         Dim brand As Object = Scalar("select ColID from ColMaster where CollumName='Brand' and DataType='Number'")
-        Assert.Equal(New Object() {1L, 4L, 6L, 3L, brand, 9L}, Column("select ColID from Details where LTID='L1' order by OrderNo"))
-        Assert.Equal({"Done", "Status", "Item", "Flag", "Brand"}, {4, 5, 6, 7, 8}.Select(Function(c) CStr(objReadWrite.flgGrid(0, c))).ToArray())
+        Assert.Equal(New Object() {1L, 4L, 6L, 20L, 3L, brand, 9L}, Column("select ColID from Details where LTID='L1' order by OrderNo"))
+        Assert.Equal({"Done", "Status", "Item", "Aisle", "Flag", "Brand"}, {4, 5, 6, 7, 8, 9}.Select(Function(c) CStr(objReadWrite.flgGrid(0, c))).ToArray())
+        Assert.Equal("Item,Aisle,Brand", objReadWrite.strTree)
         ' The values follow when the list is saved.
         app.Press(objReadWrite.ToolBar1, objReadWrite.ToolBarButton1)
         Assert.Equal(New Object() {"0", "0"}, Column("select Value from LTValue where LTID='L1' and DataID=100 and ColID in (3, " & brand & ") order by ColID"))
+    End Sub
+
+    <Fact>
+    Public Sub TickingOneColumnAndUntickingAnotherKeepsEachColumnsValues()
+        Dim cv As frmColumnView = objColumnView
+        app.Do(Sub()
+                   cv.lstCollumn.Items(2).Checked = False
+                   cv.lstCollumn.Items(4).Checked = True
+               End Sub)
+        app.Do(Sub() cv.CboViews.SelectedIndex = 0)
+        Assert.Equal({"Done", "Item", "Aisle", "Priority"}, {4, 5, 6, 7}.Select(Function(c) CStr(objReadWrite.flgGrid(0, c))).ToArray())
+        app.Press(objReadWrite.ToolBar1, objReadWrite.ToolBarButton1)
+        Assert.Equal(New Object() {"False", "0", "Milk", "", "Front"}, Column("select Value from LTValue where DataID=100 order by ColID"))
+    End Sub
+
+    <Fact>
+    Public Sub RenamingACategoryColumnKeepsItsValues()
+        Dim cv As frmColumnView = objColumnView
+        app.Do(Sub() cv.lstCollumn.Items(3).Focused = True)
+        app.Press(cv.ToolBar1, cv.ToolBarButton3)
+        app.Do(Sub()
+                   cv.txtNewCollumName.Text = "Zone"
+                   cv.cmdNewCollumOK.PerformClick()
+               End Sub)
+        app.Do(Sub() cv.CboViews.SelectedIndex = 0)
+        app.Press(objReadWrite.ToolBar1, objReadWrite.ToolBarButton1)
+        Dim zone As Object = Scalar("select ColID from ColMaster where CollumName='Zone'")
+        Assert.Equal(New Object() {"Front", "Back"}, Column("select CategoryName from CategoryMaster where LTID='L1' and ColID=" & zone))
     End Sub
 End Class

@@ -5,6 +5,7 @@ Public Class TreeViewTests
 
     Public Sub New()
         SeedList(0)
+        Exec("INSERT INTO LTValue SELECT ItemCode + 100, DataID + 50, LTID, ColID, CASE WHEN ColID <> 6 THEN Value WHEN DataID = 200 THEN 'Whole' ELSE 'Wheat' END, Ident, ParentID FROM LTValue WHERE DataID IN (200, 400)")
         app.OpenList("Shopping")
     End Sub
 
@@ -22,29 +23,31 @@ Public Class TreeViewTests
         Assert.True(items.CheckBoxes)
         Assert.Equal({"Item"}, objTreeView.cboTree.Items.Cast(Of ListViewItem).Select(Function(i) i.Text).ToArray())
         Assert.Equal(2, items.Nodes.Count)
-        Assert.StartsWith("Milk--", items.Nodes(0).Text)
+        ' A column not ticked in "Column For Tree" stays out of the text.
+        Assert.Equal("Milk--", items.Nodes(0).Text)
         app.Do(Sub() items.SelectedNode = items.Nodes(0))
-        Assert.StartsWith("Skimmed--", items.Nodes(0).Nodes(0).Text)
+        Assert.Equal("Skimmed--", items.Nodes(0).Nodes(0).Text)
         Assert.True(items.Nodes(0).Nodes(0).Checked)
         app.Do(Sub() objReadWrite.MenuItem9.PerformClick())
         Assert.True(items.Nodes(0).IsExpanded)
         app.Do(Sub() objReadWrite.MenuItem10.PerformClick())
         Assert.False(items.Nodes(0).IsExpanded)
 
+        app.Do(Sub() items.SelectedNode = items.Nodes(1))
         app.Do(Sub()
                    items.Nodes(0).Checked = True
-                   items.Nodes(1).Checked = True
+                   items.Nodes(0).Nodes(1).Checked = True
+                   items.Nodes(1).Nodes(0).Checked = True
                End Sub)
         Assert.Equal(True, objReadWrite.dtGrid.Select("NodeID=100")(0)("Done"))
-        ' Delete Checked Items takes every checked item at the top.
+        ' Delete Checked Items takes every checked item, at every level.
         Running.Answers.Enqueue("Yes")
-        app.Do(Sub() items.Nodes(0).Checked = False)
         app.Do(Sub() objReadWrite.MenuItem5.PerformClick())
-        Assert.Equal(0L, Scalar("select count(*) from LTValue where DataID=300"))
+        Assert.Equal(New Object() {300L, 450L}, Column("select distinct DataID from LTValue order by DataID"))
         Assert.Equal(1, items.Nodes.Count)
 
         app.Do(Sub() items.Nodes(0).Checked = True)
         app.Press(objTreeView.ToolBar1, objTreeView.ToolBarButton1)
-        Assert.Equal("True", Scalar("select Value from LTValue where DataID=100 and ColID=1"))
+        Assert.Equal("True", Scalar("select Value from LTValue where DataID=300 and ColID=1"))
     End Sub
 End Class
