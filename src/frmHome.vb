@@ -754,14 +754,14 @@ Partial Public Class frmHome
     End Sub
 
     ''' <summary>
-    ''' Closing this form ends the whole application, closing objReadWrite first.
+    ''' Closing this form ends the whole application, closing objReadWrite first: Home is the
+    ''' form Application.Run runs, so its message loop ends with it.
     ''' </summary>
     Private Sub frmHome_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
         objHome = Nothing
         If Not objReadWrite Is Nothing Then
             objReadWrite.Close()
         End If
-        Application.Exit()
     End Sub
 
     Private Sub CboLstTmp_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles CboLstTmp.SelectedIndexChanged
@@ -816,12 +816,13 @@ Partial Public Class frmHome
         disable()
     End Sub
 
-    Private Sub TreeList_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles TreeList.GotFocus
+    Private Sub TreeList_GotFocus(ByVal sender As Object, ByVal e As System.Windows.Forms.TreeNodeMouseClickEventArgs) Handles TreeList.NodeMouseClick
         Try
             If TreeList.Parent IsNot PnlList Then Exit Sub
+            ' Each tap on a node comes here, before the tree selects that node itself. While the
+            ' flag is set (the tap expanded a folder), nothing is opened.
+            TreeList.SelectedNode = e.Node
             If TreeList.SelectedNode Is Nothing Then Exit Sub
-            ' Focus is moved to Label6 on each pass so the tree loses focus and the next tap on it
-            ' raises GotFocus again. While the flag is set, nothing is opened.
             If isFrstTimeList Then
                 Label6.Focus()
                 If TreeList.SelectedNode.IsExpanded Or TreeList.SelectedNode.Nodes.Count > 0 Then
@@ -881,12 +882,13 @@ Partial Public Class frmHome
         End Try
     End Sub
 
-    Private Sub TreeTemplate_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles TreeTemplate.GotFocus
+    Private Sub TreeTemplate_GotFocus(ByVal sender As Object, ByVal e As System.Windows.Forms.TreeNodeMouseClickEventArgs) Handles TreeTemplate.NodeMouseClick
         Try
             If TreeTemplate.Parent IsNot PnlTemplate Then Exit Sub
+            ' Each tap on a node comes here, before the tree selects that node itself. While the
+            ' flag is set (the tap expanded a folder), nothing is opened.
+            TreeTemplate.SelectedNode = e.Node
             If TreeTemplate.SelectedNode Is Nothing Then Exit Sub
-            ' Focus is moved to Label6 on each pass so the tree loses focus and the next tap on it
-            ' raises GotFocus again. While the flag is set, nothing is opened.
             If isFrstTimeTemplate Then
                 Label6.Focus()
                 If TreeTemplate.SelectedNode.IsExpanded Or TreeTemplate.SelectedNode.Nodes.Count > 0 Then
@@ -954,6 +956,7 @@ Partial Public Class frmHome
                     objNotes.Show()
                     objHome.SendToBack()
                     objNotes.BringToFront()
+                    disable()
                 End If
             Else
                 If TreeTemplate.SelectedNode Is Nothing Then Exit Sub
@@ -966,9 +969,9 @@ Partial Public Class frmHome
                     objNotes.Show()
                     objHome.SendToBack()
                     objNotes.BringToFront()
+                    disable()
                 End If
             End If
-            disable()
         Catch ex As Exception
         End Try
     End Sub
@@ -1027,12 +1030,14 @@ Partial Public Class frmHome
 
     Private Sub CmdOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CmdOK.Click
         pnlFolder.Visible = False
-        ' An empty or blank name closes the panel without changes. Only "Add List" reopens it with
-        ' a message.
+        ' An empty or blank name closes the panel without changes and leaves Home usable, as
+        ' Cancel does. Only "Add List" reopens it with a message.
         If Trim(txtName.Text) = "" Then
             If strEvent = "Add List" Then
                 pnlFolder.Visible = True
                 MsgBox("Please Enter Name For The New List")
+            Else
+                enable()
             End If
             Exit Sub
         End If

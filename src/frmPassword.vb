@@ -183,14 +183,12 @@ Public Class frmPassword
                         objHome.previousList = Split(objListName.SelectedNode.Tag, ",")(1)
                         objReadWrite.CboViews.SelectedIndex = 0
                         objReadWrite.lblListName.Text = objListName.SelectedNode.Text
+                        Me.Close()
                     Else
                         objReadWrite.Show()
                         objReadWrite.BringToFront()
                         objReadWrite.CboViews.SelectedIndex = 0
                         objReadWrite.lblListName.Text = objListName.SelectedNode.Text
-                        objHome.enable()
-                        objHome.BringToFront()
-                        objHome.Show()
                         Me.Close()
                     End If
                 Else

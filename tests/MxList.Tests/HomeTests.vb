@@ -64,10 +64,36 @@ Public Class HomeTests
         NameAndOk(objHome.MenuItem3, "Garden")
         Assert.Equal(Scalar("select ItemCode from Master where FolderName='Home'"), Scalar("select ParentCode from Master where FolderName='Garden'"))
 
-        ' A blank name only closes the panel.
+        ' A blank name only closes the panel, and Home stays usable.
         NameAndOk(objHome.MenuItem3, "  ")
         Assert.Equal(3L, Scalar("select count(*) from Master"))
         Assert.False(objHome.pnlFolder.Visible)
+        Assert.True(objHome.CmdNew.Enabled)
+    End Sub
+
+    <Fact>
+    Public Sub ATapOpensTheListTappedEveryTimeAndNothingElse()
+        SeedList(0)
+        Exec("INSERT INTO Master VALUES(5, 'L3', 0, 'Errands', 0, '', 0, ''); INSERT INTO Details VALUES('L3', 6, 0, 1); INSERT INTO Details VALUES('L3', 9, 1, 0)")
+        app.ShowLists()
+        ' The tree taking the focus, as at start, opens nothing.
+        app.Do(Sub() objHome.TreeList.Focus())
+        Assert.Null(objReadWrite)
+        For Each name As String In {"Shopping", "Errands", "Errands"}
+            app.TapNode(objHome.TreeList, name)
+            Assert.Equal(name, objReadWrite.lblListName.Text)
+            Assert.False(objHome.CmdNew.Enabled)
+            app.Press(objReadWrite.ToolBar1, objReadWrite.ToolBarButton1)
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub ClosingHomeWithAListOpenEndsTheProgram()
+        SeedList(0)
+        app.OpenList("Shopping")
+        app.Dispose()
+        Assert.True(app.Ended)
+        Assert.Null(objReadWrite)
     End Sub
 
     <Fact>
@@ -121,7 +147,11 @@ Public Class HomeTests
     Public Sub ListNoteIsShownAndSaved()
         SeedFolderWithList()
         app.ShowLists()
+        ' A folder has no note, and Home stays usable.
         [Select](objHome.TreeList, "Work")
+        app.Do(Sub() objHome.MenuItem11.PerformClick())
+        Assert.Null(objNotes)
+        Assert.True(objHome.CmdNew.Enabled)
         [Select](objHome.TreeList, "Shopping")
         app.Do(Sub() objHome.MenuItem11.PerformClick())
         Assert.Equal("buy early", objNotes.txtNote.Text)

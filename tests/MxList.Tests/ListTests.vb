@@ -34,11 +34,19 @@ Public Class ListTests
                End Sub)
         Assert.Equal("Please enter correct password", Running.Messages.Last())
         Assert.Null(objReadWrite)
-        app.Do(Sub()
-                   objPassword.txtPassAgain.Text = "pw"
-                   objPassword.cmdPassOK.PerformClick()
-               End Sub)
-        Assert.Equal({"Milk", "Bread"}, app.GridColumn(5))
+        ' The right password opens the list, the first time and again after Done, and Home
+        ' stays behind it.
+        For Each time As Integer In {1, 2}
+            app.Do(Sub()
+                       objPassword.txtPassAgain.Text = "pw"
+                       objPassword.cmdPassOK.PerformClick()
+                   End Sub)
+            Assert.Equal({"Milk", "Bread"}, app.GridColumn(5))
+            Assert.Null(objPassword)
+            Assert.False(objHome.CmdNew.Enabled)
+            app.Press(objReadWrite.ToolBar1, objReadWrite.ToolBarButton1)
+            app.OpenList("Shopping")
+        Next
     End Sub
 
     <Fact>

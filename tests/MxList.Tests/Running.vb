@@ -83,8 +83,21 @@ Public NotInheritable Class Running
     ''' <summary>Taps a list in Home's list tree, as a user opens it.</summary>
     Public Sub OpenList(ByVal name As String)
         ShowLists()
-        [Do](Sub() objHome.TreeList.SelectedNode = objHome.TreeList.Nodes.Cast(Of TreeNode).First(Function(n) n.Text = name))
-        [Do](Sub() Raise(objHome.TreeList, "OnGotFocus"))
+        TapNode(objHome.TreeList, name)
+    End Sub
+
+    ''' <summary>
+    ''' Taps a top-level node of a tree with the mouse messages of a tap, which Mono delivers as
+    ''' the focus first, then the mouse down, the click and the selection, and the mouse up.
+    ''' </summary>
+    Public Sub TapNode(ByVal tree As TreeView, ByVal name As String)
+        [Do](Sub()
+                 Dim b As Drawing.Rectangle = tree.Nodes.Cast(Of TreeNode).First(Function(n) n.Text = name).Bounds
+                 Dim at As New IntPtr((b.Top + 2) << 16 Or (b.Left + 2))
+                 For Each msg As Integer In {&H201, &H202}
+                     GetType(Control).GetMethod("WndProc", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(tree, New Object() {Message.Create(tree.Handle, msg, New IntPtr(1), at)})
+                 Next
+             End Sub)
     End Sub
 
     ''' <summary>Presses a toolbar button as a tap does.</summary>
@@ -110,16 +123,10 @@ Public NotInheritable Class Running
         main.Invoke(New Action(AddressOf Application.DoEvents))
     End Sub
 
-    ''' <summary>
-    ''' Ends the program: closes the licence form, or disposes Home, its main form, since Home's
-    ''' own Closing calls Application.Exit, which under Mono raises Closing again.
-    ''' </summary>
+    ''' <summary>Ends the program as a user does: closes its main form, Home or the licence form.</summary>
     Public Sub Dispose() Implements IDisposable.Dispose
-        If main Is objLic Then
-            main.Invoke(New Action(AddressOf main.Close))
-        Else
-            main.Invoke(New Action(AddressOf main.Dispose))
-        End If
+        If Ended Then Return
+        main.Invoke(New Action(AddressOf main.Close))
         Ended = ui.Join(10000)
     End Sub
 End Class
