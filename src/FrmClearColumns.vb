@@ -36,6 +36,7 @@ Public Class frmClearColumns
         lstClearColumn.Size = New System.Drawing.Size(184, 132)
         label1.Location = New System.Drawing.Point(2, 13)
         label1.Size = New System.Drawing.Size(237, 24)
+        Me.ClientSize = New System.Drawing.Size(240, 262)
     End Function
     Protected Function square()
         cmdClear.Location = New System.Drawing.Point(16, 160)

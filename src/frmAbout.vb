@@ -67,9 +67,6 @@ Public Class frmAbout
         ' the same size, so it stops there.
         Me.ClientSize = New System.Drawing.Size(312, 189)
     End Function
-    ''' <summary>
-    ''' Unlike the other two layouts, this one leaves ClientSize as it is.
-    ''' </summary>
     Protected Function portrait()
         'scrn orientation
         Dim resources As System.Resources.ResourceManager = New System.Resources.ResourceManager(GetType(frmAbout))
@@ -98,6 +95,7 @@ Public Class frmAbout
             .Location = New System.Drawing.Point(0, 114)
             .Size = New System.Drawing.Size(240, 58)
         End With
+        Me.ClientSize = New System.Drawing.Size(240, 222)
     End Function
     ''' <summary>
     ''' Every value here matches the designer layout, so this restores the startup arrangement.

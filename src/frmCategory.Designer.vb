@@ -94,10 +94,10 @@ Partial Class frmCategory
         Me.TreeView1.ImageIndex = -1
         Me.TreeView1.SelectedImageIndex = -1
         Me.TreeView1.Size = New System.Drawing.Size(210, 104)
+        Me.Menu = Me.MainMenu1
         Me.ClientSize = New System.Drawing.Size(226, 189)
         Me.Controls.Add(Me.pnlValue)
         Me.Controls.Add(Me.pnlCat)
-        Me.Menu = Me.MainMenu1
         Me.Text = "frmCategory"
 
     End Sub

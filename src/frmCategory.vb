@@ -17,10 +17,10 @@ Public Class frmCategory
     End Sub
 
     ''' <summary>
-    ''' Portrait sets no ClientSize and keeps the form's current one.
+    ''' Portrait fits the form to pnlCat.
     ''' </summary>
     Protected Function portrait()
-        pnlCat.Location = New Point(-2, -1)
+        pnlCat.Location = New Point(0, 0)
         pnlCat.Size = New Size(245, 272)
 
         pnlValue.Location = New Point(5, 40)
@@ -61,7 +61,7 @@ Public Class frmCategory
 
         Label12.Location = New System.Drawing.Point(61, 3)
         Label12.Size = New System.Drawing.Size(120, 20)
-
+        ClientSize = New System.Drawing.Size(245, 272)
     End Function
     ''' <summary>
     ''' Landscape leaves pnlCat where it was and widens the form to 306.
@@ -105,7 +105,7 @@ Public Class frmCategory
         Label12.Location = New System.Drawing.Point(61, 3)
         Label12.Size = New System.Drawing.Size(120, 20)
 
-        ClientSize = New System.Drawing.Size(306, 183)
+        ClientSize = New System.Drawing.Size(306, 184)
 
     End Function
     ''' <summary>
@@ -148,7 +148,7 @@ Public Class frmCategory
 
         TreeView1.Size = New System.Drawing.Size(210, 104)
 
-        ClientSize = New System.Drawing.Size(234, 189)
+        ClientSize = New System.Drawing.Size(240, 189)
 
     End Function
 

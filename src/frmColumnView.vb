@@ -15,18 +15,19 @@ Public Class frmColumnView
 
     Public Sub New()
         MyBase.New()
+        ' These bounds are the designer's; the layout run by InitializeComponent moves them.
+        cmdUp.Bounds = New Rectangle(208, 70, 24, 24)
+        cmdDown.Bounds = New Rectangle(208, 110, 24, 24)
 
         'This call is required by the Windows Form Designer.
         InitializeComponent()
         ' The up and down buttons are created here rather than in the designer. ImageList1 images
         ' 0 and 1 are the up button's normal and pressed faces, and 2 and 3 are the down button's.
         pnlCollums.Controls.Add(cmdUp)
-        cmdUp.Bounds = New Rectangle(208, 70, 24, 24)
         cmdUp.ForeColor = Color.Black
         cmdUp.BackgroundImage = MakeBitmap(Color.White, cmdUp.Width, cmdUp.Height, ImageList1.Images(0))
         cmdUp.PressedImage = MakeBitmap(Color.White, cmdUp.Width, cmdUp.Height, ImageList1.Images(1))
         pnlCollums.Controls.Add(cmdDown)
-        cmdDown.Bounds = New Rectangle(208, 110, 24, 24)
         cmdDown.ForeColor = Color.Black
         cmdDown.BackgroundImage = MakeBitmap(Color.White, cmdDown.Width, cmdDown.Height, ImageList1.Images(2))
         cmdDown.PressedImage = MakeBitmap(Color.White, cmdDown.Width, cmdDown.Height, ImageList1.Images(3))
@@ -70,25 +71,25 @@ Public Class frmColumnView
         lblName.Location = New System.Drawing.Point(8, 24)
         lblName.Size = New System.Drawing.Size(40, 20)
         ImageListToolBar.ImageSize = New System.Drawing.Size(24, 18)
-        Me.ClientSize = New System.Drawing.Size(314, 166)
+        Me.ClientSize = New System.Drawing.Size(319, 210)
     End Function
 
     Protected Function portrait()
         Dim resources As System.Resources.ResourceManager = New System.Resources.ResourceManager(GetType(frmColumnView))
-        pnlCollums.Location = New System.Drawing.Point(-6, 28)
+        pnlCollums.Location = New System.Drawing.Point(0, 28)
         pnlCollums.Size = New System.Drawing.Size(245, 236)
         lstCollumn.Location = New System.Drawing.Point(8, 5)
         lstCollumn.Size = New System.Drawing.Size(192, 227)
         ColumnHeader1.Width = 100
         ColumnHeader2.Width = 90
-        Panel1.Location = New System.Drawing.Point(2, 1)
+        Panel1.Location = New System.Drawing.Point(0, 1)
         Panel1.Size = New System.Drawing.Size(245, 40)
         CboViews.Location = New System.Drawing.Point(132, 3)
         CboViews.Size = New System.Drawing.Size(107, 22)
         lblListName.Location = New System.Drawing.Point(1, 4)
         lblListName.Size = New System.Drawing.Size(133, 20)
         ImageList1.ImageSize = New System.Drawing.Size(24, 24)
-        pnlNewCollums.Location = New System.Drawing.Point(-2, 8)
+        pnlNewCollums.Location = New System.Drawing.Point(0, 8)
         pnlNewCollums.Size = New System.Drawing.Size(245, 242)
         cmdNewCollumCancel.Location = New System.Drawing.Point(171, 213)
         cmdNewCollumCancel.Size = New System.Drawing.Size(60, 20)
@@ -104,6 +105,7 @@ Public Class frmColumnView
         lblName.Size = New System.Drawing.Size(40, 20)
         ImageListToolBar.ImageSize = New System.Drawing.Size(24, 18)
         ToolBarButton4.ImageIndex = 3
+        Me.ClientSize = New System.Drawing.Size(245, 296)
     End Function
 
     Protected Function square()
@@ -138,7 +140,7 @@ Public Class frmColumnView
         lblName.Location = New System.Drawing.Point(8, 24)
         lblName.Size = New System.Drawing.Size(40, 20)
         ImageListToolBar.ImageSize = New System.Drawing.Size(24, 18)
-        Me.ClientSize = New System.Drawing.Size(239, 153)
+        Me.ClientSize = New System.Drawing.Size(240, 214)
 
     End Function
 

@@ -87,11 +87,11 @@ Partial Class frmExportItem
         Me.TreeView1.ImageIndex = -1
         Me.TreeView1.SelectedImageIndex = -1
         Me.TreeView1.Size = New System.Drawing.Size(225, 139)
+        Me.Menu = Me.MainMenu1
         Me.ClientSize = New System.Drawing.Size(234, 189)
         Me.ControlBox = False
         Me.Controls.Add(Me.pnlNewList)
         Me.Controls.Add(Me.pnlNewListName)
-        Me.Menu = Me.MainMenu1
         Me.Text = "MxList-Export Items"
 
     End Sub

@@ -98,7 +98,7 @@ Public Class frmExportItem
         Me.Label11.Location = New System.Drawing.Point(30, 23)
         Me.Label11.Size = New System.Drawing.Size(176, 20)
         Me.TreeView1.Size = New System.Drawing.Size(225, 139)
-        Me.ClientSize = New System.Drawing.Size(234, 189)
+        Me.ClientSize = New System.Drawing.Size(240, 189)
 
     End Function
 
@@ -124,9 +124,6 @@ Public Class frmExportItem
                     .Visible = False
                     With Me.pnlNewListName
                         .Visible = True
-                        ' This sets the name panel's position after the panel switch, overriding
-                        ' the orientation layouts.
-                        .Top = 128
                         .BringToFront()
                     End With
                 End With

@@ -170,6 +170,7 @@ Partial Public Class frmItemView
         Me.ImageListToolBar.ImageSize = New System.Drawing.Size(24, 18)
         Me.ClientSize = New System.Drawing.Size(318, 189)
         Me.ControlBox = False
+        Me.Controls.Add(Me.ToolBar1)
         Me.Controls.Add(Me.Panel3)
         Me.Controls.Add(Me.pnlCtl)
         Me.Controls.Add(Me.Panel2)
@@ -177,7 +178,6 @@ Partial Public Class frmItemView
         Me.Controls.Add(Me.lblColID)
         Me.Controls.Add(Me.lblType)
         Me.Controls.Add(Me.pnlCategory)
-        Me.Controls.Add(Me.ToolBar1)
         Me.Menu = Me.MainMenu1
         Me.MinimizeBox = False
 
@@ -228,7 +228,7 @@ Partial Public Class frmItemView
         Me.Labelctg.Location = New System.Drawing.Point(10, 14)
         Me.Labelctg.Size = New System.Drawing.Size(208, 24)
         Me.TreeView1.Size = New System.Drawing.Size(239, 120)
-        Me.Panel2.Location = New System.Drawing.Point(0, -1)
+        Me.Panel2.Location = New System.Drawing.Point(0, 0)
         Me.Panel2.Size = New System.Drawing.Size(240, 28)
         Me.CboViews.Location = New System.Drawing.Point(132, 3)
         Me.CboViews.Size = New System.Drawing.Size(107, 23)
@@ -246,6 +246,7 @@ Partial Public Class frmItemView
         Me.Labelidnt.Location = New System.Drawing.Point(78, 8)
         Me.Labelidnt.Size = New System.Drawing.Size(40, 16)
         Me.ImageListToolBar.ImageSize = New System.Drawing.Size(24, 18)
+        Me.ClientSize = New System.Drawing.Size(240, 296)
     End Function
 
 End Class

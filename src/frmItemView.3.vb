@@ -61,7 +61,7 @@ Partial Public Class frmItemView
         Me.TreeView1.Size = New System.Drawing.Size(307, 80)
 
 
-        Me.Panel2.Location = New System.Drawing.Point(0, -1)
+        Me.Panel2.Location = New System.Drawing.Point(0, 0)
         Me.Panel2.Size = New System.Drawing.Size(307, 28)
         ' 120 + 187 = 307, so the combo ends exactly at Panel2's right edge.
         Me.CboViews.Location = New System.Drawing.Point(120, 3)
@@ -82,7 +82,7 @@ Partial Public Class frmItemView
         Me.Labelidnt.Location = New System.Drawing.Point(78, 8)
         Me.Labelidnt.Size = New System.Drawing.Size(40, 16)
         Me.ImageListToolBar.ImageSize = New System.Drawing.Size(24, 18)
-        Me.ClientSize = New System.Drawing.Size(320, 214)
+        Me.ClientSize = New System.Drawing.Size(320, 216)
 
     End Function
     ''' <summary>
@@ -127,7 +127,7 @@ Partial Public Class frmItemView
         Me.Labelctg.Location = New System.Drawing.Point(10, 14)
         Me.Labelctg.Size() = New System.Drawing.Size(208, 24)
         Me.TreeView1.Size() = New System.Drawing.Size(225, 110)
-        Me.Panel2.Location = New System.Drawing.Point(0, -1)
+        Me.Panel2.Location = New System.Drawing.Point(0, 0)
         Me.Panel2.Size() = New System.Drawing.Size(227, 28)
         Me.CboViews.Location = New System.Drawing.Point(132, 3)
         Me.CboViews.Size() = New System.Drawing.Size(92, 23)
@@ -145,7 +145,7 @@ Partial Public Class frmItemView
         Me.Labelidnt.Location = New System.Drawing.Point(78, 8)
         Me.Labelidnt.Size() = New System.Drawing.Size(40, 16)
         Me.ImageListToolBar.ImageSize = New System.Drawing.Size(24, 18)
-        Me.ClientSize = New System.Drawing.Size(240, 189)
+        Me.ClientSize = New System.Drawing.Size(240, 214)
     End Function
     Private Sub cmdUp_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdUp.Click
         ' Each press adds 20 and stops once Top reaches 26 or more. From the landscape start of

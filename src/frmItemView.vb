@@ -49,6 +49,10 @@ Partial Public Class frmItemView
 
     Public Sub New()
         MyBase.New()
+        ' Set before InitializeComponent, whose layout then places the buttons; the second is at the
+        ' same x as cmdUp, 166 pixels lower (192 minus 26).
+        cmdUp.Bounds = New Rectangle(224, 26, 16, 16)
+        cmdDown.Bounds = New Rectangle(224, 192, 16, 16)
 
         'This call is required by the Windows Form Designer.
         InitializeComponent()
@@ -57,7 +61,6 @@ Partial Public Class frmItemView
         cmdUp.Parent = Me
         ' Bounds must be set before the bitmaps below, because they take their size from Width and
         ' Height. Here that makes 16 by 16 images.
-        cmdUp.Bounds = New Rectangle(224, 26, 16, 16)
         cmdUp.ForeColor = Color.Black
         cmdUp.BackColor = Color.Red
         ' ImageList2 is filled only by InitializeComponent, so these images can't be built before
@@ -66,8 +69,6 @@ Partial Public Class frmItemView
         cmdUp.PressedImage = MakeBitmap(Color.White, cmdUp.Width, cmdUp.Height, CType(ImageList2.Images(1), Bitmap))
 
         cmdDown.Parent = Me
-        ' Same x as cmdUp, and 166 pixels lower (192 minus 26).
-        cmdDown.Bounds = New Rectangle(224, 192, 16, 16)
         cmdDown.ForeColor = Color.Black
         cmdDown.BackColor = Color.Red
         ' Images 2 and 3 serve the down button the same way.

@@ -65,7 +65,7 @@ Partial Public Class frmNoteView
         Me.ImageListToolBar.Images.Add(CType(resources.GetObject("resource1"), System.Drawing.Image))
         Me.ImageListToolBar.Images.Add(CType(resources.GetObject("resource2"), System.Drawing.Image))
         Me.ImageListToolBar.ImageSize = New System.Drawing.Size(24, 18)
-        Me.ClientSize = New System.Drawing.Size(234, 166)
+        Me.ClientSize = New System.Drawing.Size(239, 188)
         Me.ControlBox = False
         Me.Controls.Add(Me.txtNote)
         Me.Controls.Add(Me.Panel1)

@@ -14,6 +14,7 @@ Public Class frmNotes
 		Me.Controls.Add(Me.Label8)
 		Me.Controls.Add(Me.txtNote)
 		Me.Text = "MxList-Notes"
+		Me.ClientSize = New System.Drawing.Size(240, 270)
 	End Function
 
 	Protected Function landscape()
@@ -33,7 +34,7 @@ Public Class frmNotes
 		Me.Label8.Size = New System.Drawing.Size(237, 16)
 		Me.txtNote.Location = New System.Drawing.Point(0, 24)
 		Me.txtNote.Size = New System.Drawing.Size(232, 126)
-		Me.ClientSize = New System.Drawing.Size(234, 189)
+		Me.ClientSize = New System.Drawing.Size(240, 189)
 	End Function
 
 	Private Sub frmNotes_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing

@@ -87,6 +87,7 @@ Partial Class frmPassword
         '
         'frmPassword
         '
+        Me.Menu = Me.MainMenu1
         Me.ClientSize = New System.Drawing.Size(234, 161)
         Me.ControlBox = False
         Me.Controls.Add(Me.cmdClearPass)
@@ -97,7 +98,6 @@ Partial Class frmPassword
         Me.Controls.Add(Me.Label9)
         Me.Controls.Add(Me.txtPass)
         Me.Controls.Add(Me.Label7)
-        Me.Menu = Me.MainMenu1
         Me.Text = "MxList-Password"
 
     End Sub

@@ -34,6 +34,7 @@ Public Class frmPassword
         txtPass.Size = New System.Drawing.Size(238, 20)
         Label7.Location = New System.Drawing.Point(0, 8)
         Label7.Size = New System.Drawing.Size(240, 31)
+        Me.ClientSize = New System.Drawing.Size(240, 248)
     End Function
 
 #End Region
@@ -82,7 +83,7 @@ Public Class frmPassword
         txtPass.Size = New System.Drawing.Size(216, 22)
         Label7.Location = New System.Drawing.Point(0, 8)
         Label7.Size = New System.Drawing.Size(240, 18)
-        Me.ClientSize = New System.Drawing.Size(234, 161)
+        Me.ClientSize = New System.Drawing.Size(240, 161)
     End Function
 
 #End Region

@@ -203,7 +203,7 @@ Partial Public Class frmReadWrite
         Me.ImageListView.ImageSize = New System.Drawing.Size(24, 22)
         Me.ImageListTree.ImageSize = New System.Drawing.Size(16, 16)
         Me.ImageListToolBar.ImageSize = New System.Drawing.Size(24, 18)
-        Me.ClientSize = New System.Drawing.Size(246, 270)
+        Me.ClientSize = New System.Drawing.Size(246, 300)
 
     End Function
     Protected Function landscape()
@@ -233,7 +233,7 @@ Partial Public Class frmReadWrite
         Me.ImageListView.ImageSize = New System.Drawing.Size(24, 22)
         Me.ImageListTree.ImageSize = New System.Drawing.Size(16, 16)
         Me.ImageListToolBar.ImageSize = New System.Drawing.Size(24, 18)
-        Me.ClientSize = New System.Drawing.Size(320, 189)
+        Me.ClientSize = New System.Drawing.Size(320, 212)
     End Function
 
     Protected Function square()
@@ -262,7 +262,7 @@ Partial Public Class frmReadWrite
         Me.ImageListView.ImageSize = New System.Drawing.Size(24, 22)
         Me.ImageListTree.ImageSize = New System.Drawing.Size(16, 16)
         Me.ImageListToolBar.ImageSize = New System.Drawing.Size(24, 18)
-        Me.ClientSize = New System.Drawing.Size(238, 189)
+        Me.ClientSize = New System.Drawing.Size(240, 216)
 
     End Function
 

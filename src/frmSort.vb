@@ -14,8 +14,7 @@ Public Class frmSort
     End Sub
 
     Protected Function portrait()
-        ' Combo widths are not set here, so they keep the width from the last layout applied. The
-        ' form's ClientSize is also left unchanged.
+        ' Combo widths are not set here, so they keep the width from the last layout applied.
         cmdSortOK.Location = New System.Drawing.Point(9, 245)
         cmdSortOK.Size = New System.Drawing.Size(60, 20)
         lstSort4.Location = New System.Drawing.Point(157, 205)
@@ -44,6 +43,7 @@ Public Class frmSort
         Label5.Size = New System.Drawing.Size(59, 21)
         lstSort2.Location = New System.Drawing.Point(157, 100)
         lstSort2.Size = New System.Drawing.Size(80, 30)
+        Me.ClientSize = New System.Drawing.Size(240, 270)
     End Function
     Protected Function landscape()
         ' These are the same coordinates and sizes as InitializeComponent, so this restores the
@@ -78,7 +78,7 @@ Public Class frmSort
         cmdSortClear.Size = New System.Drawing.Size(60, 20)
         cmdSortCancel.Location = New System.Drawing.Point(106, 166)
         cmdSortCancel.Size = New System.Drawing.Size(60, 20)
-        Label5.Location = New System.Drawing.Point(120, -2)
+        Label5.Location = New System.Drawing.Point(120, 0)
         Label5.Size = New System.Drawing.Size(59, 21)
         Me.ClientSize = New System.Drawing.Size(334, 189)
     End Function
@@ -115,7 +115,7 @@ Public Class frmSort
         cmdSortClear.Size = New System.Drawing.Size(60, 20)
         cmdSortCancel.Location = New System.Drawing.Point(80, 166)
         cmdSortCancel.Size = New System.Drawing.Size(60, 20)
-        Label5.Location = New System.Drawing.Point(46, -2)
+        Label5.Location = New System.Drawing.Point(46, 0)
         Label5.Size = New System.Drawing.Size(59, 21)
         Me.ClientSize = New System.Drawing.Size(234, 189)
     End Function

@@ -37,7 +37,7 @@ Public Class frmTreeView
 #End Region
 
     ''' <summary>
-    ''' Unlike landscape and square, this leaves ClientSize and the toolbar image size as they were.
+    ''' Unlike landscape and square, this leaves the toolbar image size as it was.
     ''' </summary>
     Protected Function Portrait()
         Dim lstItem As New ListViewItem
@@ -52,12 +52,13 @@ Public Class frmTreeView
         Label7.Size = New Size(102, 19)
         TreeItems.Location = New Point(3, 60)
         TreeItems.Size = New Size(229, 185)
-        Panel1.Location = New Point(-2, 1)
+        Panel1.Location = New Point(0, 1)
         Panel1.Size = New Size(245, 40)
         CboViews.Location = New Point(132, 3)
         CboViews.Size = New Size(107, 22)
         lblListName.Location = New Point(1, 4)
         lblListName.Size = New Size(133, 20)
+        Me.ClientSize = New Size(245, 300)
 
     End Function
     Protected Function landscape()
@@ -80,7 +81,7 @@ Public Class frmTreeView
         lblListName.Location = New Point(1, 4)
         lblListName.Size = New Size(119, 20)
         ImageListToolBar.ImageSize = New Size(24, 18)
-        Me.ClientSize = New Size(320, 166)
+        Me.ClientSize = New Size(320, 208)
     End Function
     Protected Function square()
         Dim lstItem As New ListViewItem
@@ -102,7 +103,7 @@ Public Class frmTreeView
         lblListName.Location = New Point(1, 4)
         lblListName.Size = New Size(125, 20)
         ImageListToolBar.ImageSize = New Size(24, 18)
-        Me.ClientSize = New Size(234, 166)
+        Me.ClientSize = New Size(240, 196)
 
     End Function
     

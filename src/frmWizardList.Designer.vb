@@ -264,12 +264,12 @@ Partial Class frmWizardList
         '
         'frmWizardList
         '
+        Me.Menu = Me.MainMenu1
         Me.ClientSize = New System.Drawing.Size(250, 199)
         Me.ControlBox = False
         Me.Controls.Add(Me.pnlWizardTree)
         Me.Controls.Add(Me.pnlWizardColumns)
         Me.Controls.Add(Me.pnlFolder)
-        Me.Menu = Me.MainMenu1
         Me.Text = "MxList-List Creation"
 
     End Sub

@@ -10,6 +10,9 @@ Public Class frmWizardList
 
     Public Sub New()
         MyBase.New()
+        ' Set before InitializeComponent, whose layout then places the buttons.
+        cmdUp.Bounds = New Rectangle(215, 95, 24, 24)
+        cmdDown.Bounds = New Rectangle(215, 130, 24, 24)
 
         'This call is required by the Windows Form Designer.
         InitializeComponent()
@@ -18,14 +21,12 @@ Public Class frmWizardList
         ' call.
         pnlWizardColumns.Controls.Add(cmdUp)
         With cmdUp
-            .Bounds = New Rectangle(215, 95, 24, 24)
             .ForeColor = Color.Black
             .BackgroundImage = MakeBitmap(Color.White, .Width, .Height, ImageList3.Images(0))
             .PressedImage = MakeBitmap(Color.White, .Width, .Height, ImageList3.Images(1))
         End With
         pnlWizardColumns.Controls.Add(cmdDown)
         With cmdDown
-            .Bounds = New Rectangle(215, 130, 24, 24)
             .ForeColor = Color.Black
             .BackgroundImage = MakeBitmap(Color.White, .Width, .Height, ImageList3.Images(2))
             .PressedImage = MakeBitmap(Color.White, .Width, .Height, ImageList3.Images(3))
@@ -115,6 +116,7 @@ Public Class frmWizardList
 
         Me.ImageList3.ImageSize = New System.Drawing.Size(24, 24)
 
+        Me.ClientSize = New System.Drawing.Size(318, 188)
     End Function
     Protected Function portrait()
         Dim resources As System.Resources.ResourceManager = New System.Resources.ResourceManager(GetType(frmWizardList))
@@ -191,7 +193,7 @@ Public Class frmWizardList
 
         Me.TreeView2.ImageIndex = -1
         Me.TreeView2.SelectedImageIndex = -1
-        Me.TreeView2.Size = New System.Drawing.Size(245, 99)
+        Me.TreeView2.Size = New System.Drawing.Size(240, 99)
 
         Me.ImageList3.ImageSize = New System.Drawing.Size(24, 24)
         Me.ClientSize = New System.Drawing.Size(250, 270)

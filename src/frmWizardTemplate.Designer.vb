@@ -88,6 +88,7 @@ Partial Class frmWizardTemplate
         '
         'frmWizardTemplate
         '
+        Me.Menu = Me.MainMenu1
         Me.ClientSize = New System.Drawing.Size(234, 166)
         Me.ControlBox = False
         Me.Controls.Add(Me.TreeList)
@@ -96,7 +97,6 @@ Partial Class frmWizardTemplate
         Me.Controls.Add(Me.cmdNewTemplate)
         Me.Controls.Add(Me.cmdCancelTemplate)
         Me.Controls.Add(Me.Label4)
-        Me.Menu = Me.MainMenu1
         Me.Text = "MxList-Template Creation"
 
     End Sub

@@ -53,16 +53,13 @@ Public Class frmWizardTemplate
         cmdCancelTemplate.Size = New System.Drawing.Size(60, 20)
         Label4.Location = New System.Drawing.Point(4, 2)
         Label4.Size = New System.Drawing.Size(236, 22)
-        Me.ClientSize = New System.Drawing.Size(234, 166)
+        Me.ClientSize = New System.Drawing.Size(240, 166)
     End Function
 #End Region
 
 #Region "Screen LANDSCAPE(QVGA)"
     Protected Function landscape()
         Dim resources As System.Resources.ResourceManager = New System.Resources.ResourceManager(GetType(frmWizardTemplate))
-        ' After this line, Label4 refers to a label that is not in Controls. The next lines move
-        ' that label, and the one on screen keeps its place.
-        Me.Label4 = New System.Windows.Forms.Label
         TreeList.Location = New System.Drawing.Point(1, 26)
         TreeList.Size = New System.Drawing.Size(311, 50)
         ImageList1.ImageSize = New System.Drawing.Size(16, 16)
@@ -76,6 +73,7 @@ Public Class frmWizardTemplate
         cmdCancelTemplate.Size = New System.Drawing.Size(60, 20)
         Label4.Location = New System.Drawing.Point(4, 2)
         Label4.Size = New System.Drawing.Size(236, 22)
+        Me.ClientSize = New System.Drawing.Size(312, 166)
     End Function
 #End Region
 
