@@ -231,6 +231,8 @@ Partial Public Class frmReadWrite
       End If
       If dtGrid.Rows.Count > 0 Then
         showGrid(CInt(dtCombo.Rows(cboNavigation.SelectedIndex).Item(1)))
+        ' The level shown is now the chosen one, as after the Home button.
+        parentID = CInt(dtCombo.Rows(cboNavigation.SelectedIndex).Item(1))
         j = cboNavigation.SelectedIndex
         blnload = True
         ' Drops every navigation entry after the chosen level. With four entries and index 1

@@ -59,5 +59,12 @@ Public Class NoteViewTests
         Assert.Equal("creamy", nv.txtNote.Text)
         app.Press(nv.ToolBar1, nv.ToolBarButton2)
         Assert.Equal("low fat", nv.txtNote.Text)
+
+        ' Back at the top through the navigation box, a new item is one of the top items.
+        app.Do(Sub() objReadWrite.cboNavigation.SelectedIndex = 0)
+        app.Press(objReadWrite.ToolBar1, objReadWrite.ToolBarButton2)
+        app.Do(Sub() nv.txtNote.Text = "tent pegs")
+        app.Press(objReadWrite.ToolBar1, objReadWrite.ToolBarButton2)
+        Assert.Equal(New Object() {"0|0"}, Column("select distinct Ident || '|' || ParentID from LTValue where DataID in (select DataID from LTValue where Value='tent pegs')"))
     End Sub
 End Class
