@@ -295,6 +295,7 @@ Partial Class frmHome
         Me.Icon = CType(resources.GetObject("$this.Icon"), System.Drawing.Icon)
         Me.Menu = Me.MainMenu1
         Me.MinimizeBox = False
+        Me.StartPosition = System.Windows.Forms.FormStartPosition.Manual
         Me.Text = "MxList"
 
     End Sub

@@ -51,12 +51,12 @@ Partial Public Class frmHome
     Protected Function portrait() As Object
         Dim resources As System.Resources.ResourceManager = New System.Resources.ResourceManager(GetType(frmHome))
         PnlList.Location = New System.Drawing.Point(0, 24)
-        PnlList.Size = New System.Drawing.Size(244, 212)
-        TreeList.Size = New System.Drawing.Size(244, 212)
+        PnlList.Size = New System.Drawing.Size(240, 212)
+        TreeList.Size = New System.Drawing.Size(240, 212)
         ImageList1.ImageSize = New System.Drawing.Size(16, 16)
         PnlTemplate.Location = New System.Drawing.Point(0, 25)
-        PnlTemplate.Size = New System.Drawing.Size(244, 212)
-        TreeTemplate.Size = New System.Drawing.Size(244, 208)
+        PnlTemplate.Size = New System.Drawing.Size(240, 212)
+        TreeTemplate.Size = New System.Drawing.Size(240, 208)
         pnlFolder.Location = New System.Drawing.Point(5, 40)
         pnlFolder.Size = New System.Drawing.Size(225, 99)
         cmdCancel.Location = New System.Drawing.Point(150, 63)
@@ -71,18 +71,18 @@ Partial Public Class frmHome
         TreeView1.SelectedImageIndex = -1
         TreeView1.Size = New System.Drawing.Size(225, 99)
         Panel1.Location = New System.Drawing.Point(0, 0)
-        Panel1.Size = New System.Drawing.Size(244, 40)
+        Panel1.Size = New System.Drawing.Size(240, 40)
         CboLstTmp.Location = New System.Drawing.Point(132, 3)
         CboLstTmp.Size = New System.Drawing.Size(107, 23)
         LblType.Location = New System.Drawing.Point(0, 4)
         LblType.Size = New System.Drawing.Size(77, 20)
         Panel2.Location = New System.Drawing.Point(0, 232)
-        Panel2.Size = New System.Drawing.Size(244, 40)
+        Panel2.Size = New System.Drawing.Size(240, 40)
         CmdNew.Location = New System.Drawing.Point(3, 7)
         CmdNew.Size = New System.Drawing.Size(235, 27)
         Label6.Location = New System.Drawing.Point(0, 64)
         Label6.Size = New System.Drawing.Size(32, 20)
-        ClientSize = New System.Drawing.Size(244, 272)
+        ClientSize = New System.Drawing.Size(240, 272)
     End Function
     ''' <summary>
     ''' Fixed pixel layout used when the screen is wider than tall.

@@ -169,6 +169,7 @@ Partial Public Class frmReadWrite
         Me.ImageListToolBar.ImageSize = New System.Drawing.Size(24, 18)
         Me.ClientSize = New System.Drawing.Size(238, 189)
         Me.ControlBox = False
+        Me.StartPosition = System.Windows.Forms.FormStartPosition.Manual
         Me.Controls.Add(Me.pnlGrid)
         Me.Controls.Add(Me.Panel1)
         Me.Controls.Add(Me.lblLTID)
@@ -180,7 +181,7 @@ Partial Public Class frmReadWrite
 
         Dim resources As System.Resources.ResourceManager = New System.Resources.ResourceManager(GetType(frmReadWrite))
         Me.pnlGrid.Location = New System.Drawing.Point(0, 26)
-        Me.pnlGrid.Size = New System.Drawing.Size(245, 246)
+        Me.pnlGrid.Size = New System.Drawing.Size(240, 246)
         Me.flgGrid.Location = New System.Drawing.Point(0, 26)
         Me.flgGrid.Size = New System.Drawing.Size(240, 213)
         Me.Panel2.Size = New System.Drawing.Size(240, 50)
@@ -192,7 +193,7 @@ Partial Public Class frmReadWrite
         Me.cmdHome.Size = New System.Drawing.Size(56, 20)
         Me.lblLTID.Location = New System.Drawing.Point(32, 8)
         Me.lblLTID.Size = New System.Drawing.Size(24, 20)
-        Me.Panel1.Size = New System.Drawing.Size(245, 40)
+        Me.Panel1.Size = New System.Drawing.Size(240, 40)
         Me.CboViews.Location = New System.Drawing.Point(132, 3)
         Me.CboViews.Size = New System.Drawing.Size(107, 23)
         Me.lblListName.Location = New System.Drawing.Point(1, 4)
@@ -203,7 +204,7 @@ Partial Public Class frmReadWrite
         Me.ImageListView.ImageSize = New System.Drawing.Size(24, 22)
         Me.ImageListTree.ImageSize = New System.Drawing.Size(16, 16)
         Me.ImageListToolBar.ImageSize = New System.Drawing.Size(24, 18)
-        Me.ClientSize = New System.Drawing.Size(246, 300)
+        Me.ClientSize = New System.Drawing.Size(240, 300)
 
     End Function
     Protected Function landscape()
