@@ -824,12 +824,10 @@ Partial Public Class frmHome
             TreeList.SelectedNode = e.Node
             If TreeList.SelectedNode Is Nothing Then Exit Sub
             If isFrstTimeList Then
-                Label6.Focus()
                 If TreeList.SelectedNode.IsExpanded Or TreeList.SelectedNode.Nodes.Count > 0 Then
                     isFrstTimeList = False
                 End If
             Else
-                Label6.Focus()
                 ' Only list items open: the node must be expanded or have no loaded children, and
                 ' its IsFolder field must be "False". The form stays disabled until the opened
                 ' form hands control back.
@@ -890,12 +888,10 @@ Partial Public Class frmHome
             TreeTemplate.SelectedNode = e.Node
             If TreeTemplate.SelectedNode Is Nothing Then Exit Sub
             If isFrstTimeTemplate Then
-                Label6.Focus()
                 If TreeTemplate.SelectedNode.IsExpanded Or TreeTemplate.SelectedNode.Nodes.Count > 0 Then
                     isFrstTimeTemplate = False
                 End If
             Else
-                Label6.Focus()
                 ' Only list items open: the node must be expanded or have no loaded children, and
                 ' its IsFolder field must be "False". The form stays disabled until the opened
                 ' form hands control back.
