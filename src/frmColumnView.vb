@@ -156,12 +156,14 @@ Public Class frmColumnView
                 Dim strCol2 As String = dtCol.Rows(intI)("DataType")
                 Dim bl As Boolean = dtCol.Rows(intI)("IsDefault")
                 Dim check As Boolean = lstCollumn.FocusedItem.Checked
+                Dim strText As String = lstCollumn.FocusedItem.Text
                 lstCollumn.Items.RemoveAt(intI)
                 lstItem = New ListViewItem
                 subLstItem = New ListViewItem.ListViewSubItem
 
-                ' dtCol has not been swapped yet, so row intI still holds the column being moved.
-                lstItem.Text = dtCol.Rows(intI)("ColName")
+                ' The item keeps its text, which a rename may have changed; dtCol has not been
+                ' swapped yet, so row intI still holds the type of the column being moved.
+                lstItem.Text = strText
                 subLstItem.Text = dtCol.Rows(intI)("DataType")
                 lstItem.SubItems.Add(subLstItem)
                 lstItem.Checked = check
@@ -194,10 +196,11 @@ Public Class frmColumnView
                 Dim strCol2 As String = dtCol.Rows(intI)("DataType")
                 Dim bl As Boolean = dtCol.Rows(intI)("IsDefault")
                 Dim check As Boolean = lstCollumn.FocusedItem.Checked
+                Dim strText As String = lstCollumn.FocusedItem.Text
                 lstCollumn.Items.RemoveAt(intI)
                 lstItem = New ListViewItem
                 subLstItem = New ListViewItem.ListViewSubItem
-                lstItem.Text = dtCol.Rows(intI)("ColName")
+                lstItem.Text = strText
                 subLstItem.Text = dtCol.Rows(intI)("DataType")
                 lstItem.SubItems.Add(subLstItem)
                 lstItem.Checked = check

@@ -86,4 +86,22 @@ Public Class ColumnViewTests
         Dim zone As Object = Scalar("select ColID from ColMaster where CollumName='Zone'")
         Assert.Equal(New Object() {"Front", "Back"}, Column("select CategoryName from CategoryMaster where LTID='L1' and ColID=" & zone))
     End Sub
+
+    <Fact>
+    Public Sub ARenamedColumnKeepsItsNameWhenMoved()
+        Dim cv As frmColumnView = objColumnView
+        app.Do(Sub() cv.lstCollumn.Items(1).Focused = True)
+        app.Press(cv.ToolBar1, cv.ToolBarButton3)
+        app.Do(Sub()
+                   cv.txtNewCollumName.Text = "Thing"
+                   cv.cmdNewCollumOK.PerformClick()
+               End Sub)
+        app.Do(Sub() Running.Raise(cv.cmdUp, "OnClick"))
+        Assert.Equal({"Thing", "Done"}, Names().Take(2).ToArray())
+        app.Do(Sub() cv.CboViews.SelectedIndex = 0)
+        Assert.Equal({"Thing", "Done"}, {4, 5}.Select(Function(c) CStr(objReadWrite.flgGrid(0, c))).ToArray())
+        Assert.Equal(1L, Scalar("select count(*) from ColMaster where CollumName='Item'"))
+        Dim thing As Object = Scalar("select ColID from ColMaster where CollumName='Thing'")
+        Assert.Equal(thing, Column("select ColID from Details where LTID='L1' order by OrderNo")(0))
+    End Sub
 End Class
