@@ -75,6 +75,7 @@ Partial Public Class frmItemView
                             .Top = lbl(intI).Top
                             .Left = lbl(intI).Left + 75
                             With cbo(intI)
+                                .DropDownStyle = ComboBoxStyle.DropDownList
                                 .Left = txtBox(intI).Left
                                 .Top = txtBox(intI).Top
                                 ' The combo is 17 pixels wider than the text box laid over it, so
@@ -109,6 +110,7 @@ Partial Public Class frmItemView
                             .Top = lbl(intI).Top
                             .Left = lbl(intI).Left + 75
                             With cbo(intI)
+                                .DropDownStyle = ComboBoxStyle.DropDownList
                                 .Left = txtBoxN(intI).Left
                                 .Top = txtBoxN(intI).Top
                                 ' Same overlay as Category: a 123-wide text box over a 140-wide

@@ -114,4 +114,21 @@ Public Class ItemViewTests
         app.Press(iv.ToolBar1, iv.ToolBarButton1)
         Assert.Equal("Gas stove", Scalar("select Value from LTValue where DataID=200 and ColID=6"))
     End Sub
+
+    <Fact>
+    Public Sub ANumberTypedIntoAnIntegerFieldIsSaved()
+        app.OpenList("Kit")
+        app.Press(objReadWrite.ToolBar1, objReadWrite.ToolBarButton3)
+        Dim iv As frmItemView = objItemView
+        ' A tap on the Priority box hands the focus to its combo box, where the keys arrive.
+        app.Do(Sub() Field(Of TextBox())(iv, "txtBoxN")(1).Focus())
+        Dim combo As ComboBox = Field(Of ComboBox())(iv, "cbo")(1)
+        For Each msg As Integer() In {New Integer() {&H100, Keys.D7}, New Integer() {&H102, AscW("7"c)}, New Integer() {&H101, Keys.D7}}
+            app.Do(Sub() GetType(Control).GetMethod("WndProc", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(combo, New Object() {Message.Create(combo.Handle, msg(0), New IntPtr(msg(1)), IntPtr.Zero)}))
+        Next
+        app.Do(Sub() Field(Of TextBox())(iv, "txtBox")(5).Focus())
+        Assert.Equal("7", Field(Of TextBox())(iv, "txtBoxN")(1).Text)
+        app.Press(iv.ToolBar1, iv.ToolBarButton1)
+        Assert.Equal("7", Values(100)(1))
+    End Sub
 End Class
