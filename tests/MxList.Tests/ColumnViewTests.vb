@@ -21,6 +21,17 @@ Public Class ColumnViewTests
         Return objColumnView.lstCollumn.Items.Cast(Of ListViewItem).Select(Function(i) i.Text).ToArray()
     End Function
 
+    ''' <summary>Selects a column and renames it through the Rename button's panel.</summary>
+    Private Sub Rename(ByVal index As Integer, ByVal name As String)
+        Dim cv As frmColumnView = objColumnView
+        app.Do(Sub() cv.lstCollumn.Items(index).Focused = True)
+        app.Press(cv.ToolBar1, cv.ToolBarButton3)
+        app.Do(Sub()
+                   cv.txtNewCollumName.Text = name
+                   cv.cmdNewCollumOK.PerformClick()
+               End Sub)
+    End Sub
+
     <Fact>
     Public Sub AddReorderAndSaveTheColumns()
         Dim cv As frmColumnView = objColumnView
@@ -75,12 +86,7 @@ Public Class ColumnViewTests
     <Fact>
     Public Sub RenamingACategoryColumnKeepsItsValues()
         Dim cv As frmColumnView = objColumnView
-        app.Do(Sub() cv.lstCollumn.Items(3).Focused = True)
-        app.Press(cv.ToolBar1, cv.ToolBarButton3)
-        app.Do(Sub()
-                   cv.txtNewCollumName.Text = "Zone"
-                   cv.cmdNewCollumOK.PerformClick()
-               End Sub)
+        Rename(3, "Zone")
         app.Do(Sub() cv.CboViews.SelectedIndex = 0)
         app.Press(objReadWrite.ToolBar1, objReadWrite.ToolBarButton1)
         Dim zone As Object = Scalar("select ColID from ColMaster where CollumName='Zone'")
@@ -90,12 +96,7 @@ Public Class ColumnViewTests
     <Fact>
     Public Sub ARenamedColumnKeepsItsNameWhenMoved()
         Dim cv As frmColumnView = objColumnView
-        app.Do(Sub() cv.lstCollumn.Items(1).Focused = True)
-        app.Press(cv.ToolBar1, cv.ToolBarButton3)
-        app.Do(Sub()
-                   cv.txtNewCollumName.Text = "Thing"
-                   cv.cmdNewCollumOK.PerformClick()
-               End Sub)
+        Rename(1, "Thing")
         app.Do(Sub() Running.Raise(cv.cmdUp, "OnClick"))
         Assert.Equal({"Thing", "Done"}, Names().Take(2).ToArray())
         app.Do(Sub() cv.CboViews.SelectedIndex = 0)

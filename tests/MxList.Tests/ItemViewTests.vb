@@ -124,7 +124,7 @@ Public Class ItemViewTests
         app.Do(Sub() Field(Of TextBox())(iv, "txtBoxN")(1).Focus())
         Dim combo As ComboBox = Field(Of ComboBox())(iv, "cbo")(1)
         For Each msg As Integer() In {New Integer() {&H100, Keys.D7}, New Integer() {&H102, AscW("7"c)}, New Integer() {&H101, Keys.D7}}
-            app.Do(Sub() GetType(Control).GetMethod("WndProc", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(combo, New Object() {Message.Create(combo.Handle, msg(0), New IntPtr(msg(1)), IntPtr.Zero)}))
+            app.Do(Sub() Running.Send(combo, msg(0), New IntPtr(msg(1)), IntPtr.Zero))
         Next
         app.Do(Sub() Field(Of TextBox())(iv, "txtBox")(5).Focus())
         Assert.Equal("7", Field(Of TextBox())(iv, "txtBoxN")(1).Text)

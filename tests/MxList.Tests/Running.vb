@@ -95,9 +95,14 @@ Public NotInheritable Class Running
                  Dim b As Drawing.Rectangle = tree.Nodes.Cast(Of TreeNode).First(Function(n) n.Text = name).Bounds
                  Dim at As New IntPtr((b.Top + 2) << 16 Or (b.Left + 2))
                  For Each msg As Integer In {&H201, &H202}
-                     GetType(Control).GetMethod("WndProc", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(tree, New Object() {Message.Create(tree.Handle, msg, New IntPtr(1), at)})
+                     Send(tree, msg, New IntPtr(1), at)
                  Next
              End Sub)
+    End Sub
+
+    ''' <summary>Hands a window message to a control as the message loop does.</summary>
+    Public Shared Sub Send(ByVal c As Control, ByVal msg As Integer, ByVal wParam As IntPtr, ByVal lParam As IntPtr)
+        GetType(Control).GetMethod("WndProc", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(c, New Object() {Message.Create(c.Handle, msg, wParam, lParam)})
     End Sub
 
     ''' <summary>Presses a toolbar button as a tap does.</summary>
