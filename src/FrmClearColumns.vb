@@ -106,6 +106,7 @@ Public Class frmClearColumns
             objReadWrite.Show()
             Me.Close()
         Catch ex As Exception
+            MsgBox(ex.Message)
         End Try
     End Sub
 

@@ -181,10 +181,10 @@ Public Class frmCategory
     Private Sub cmdCatDelete_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdCatDelete.Click
         Try
 
-            ' Matches on name and LTID only, so the same value stored under any other category
-            ' column of this list is deleted too. Doubling single quotes keeps a value such as
+            ' Matches on name, LTID and the column shown, so the same value under another
+            ' category column of this list stays. Doubling single quotes keeps a value such as
             ' O'Neil inside the SQL string literal.
-            Dim cmddel As New AdoceCommand("Delete From CategoryMaster Where CategoryName='" & Replace(lstCategory.Text, "'", "''") & "' and LTID='" & Replace(Trim(objReadWrite.lblLTID.Text), "'", "''") & "' ", con)
+            Dim cmddel As New AdoceCommand("Delete From CategoryMaster Where CategoryName='" & Replace(lstCategory.Text, "'", "''") & "' and LTID='" & Replace(Trim(objReadWrite.lblLTID.Text), "'", "''") & "' and ColID=" & Val(dtcbo.Rows.Item(cboCategory.SelectedIndex).Item(1)) & " ", con)
             cmddel.ExecuteNonQuery()
 
             If Not lstCategory.SelectedIndex = -1 Then

@@ -312,7 +312,7 @@ Public Class frmColumnView
     ''' <summary>
     ''' Rewrites the Details rows for this list from the ticked columns, rebuilds
     ''' objReadWrite.dtGrid in the new column order, then refreshes the main view. Any exception is
-    ''' caught and discarded here.
+    ''' caught here and its message shown.
     ''' </summary>
     Public Sub saveCollums()
         Dim strDataType As String
@@ -558,6 +558,7 @@ Public Class frmColumnView
             objReadWrite.issorted = False
             If objSort IsNot Nothing Then objSort.Close()
         Catch ex As Exception
+            MsgBox(ex.Message)
         End Try
     End Sub
 

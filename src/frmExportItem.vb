@@ -186,8 +186,8 @@ Public Class frmExportItem
     End Sub
 
     Private Sub cmdNewListOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdNewListOK.Click
-        ' Any exception below ends the handler silently. Rows already written stay in place and
-        ' the form stays open.
+        ' Any exception below ends the handler with its message. Rows already written stay in place
+        ' and the form stays open.
         Try
             ' A name that is blank or only spaces is rejected before anything is written.
             If Trim(Me.txtListName.Text) <> "" Then
@@ -333,6 +333,7 @@ Public Class frmExportItem
                         rec.Fields("Ident").Value = Val(dtNMaster.Rows(j)("Ident"))
                         rec.Fields("ParentID").Value = Val(dtNMaster.Rows(j)("ParentID"))
                         rec.Update()
+                        k = k + 1
                     Next
                 Next
                 rec.Close()
@@ -366,7 +367,7 @@ Public Class frmExportItem
             Me.Close()
 
         Catch ex As Exception
-
+            MsgBox(ex.Message)
         End Try
     End Sub
     

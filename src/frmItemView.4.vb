@@ -390,9 +390,10 @@ Partial Public Class frmItemView
             pnlCategory.Visible = False
             bln_from_values = False
         Catch ex As Exception
+            MsgBox(ex.Message)
         Finally
-            ' Runs even when the save fails. Errors are discarded, but the category panel is
-            ' hidden and all toolbar buttons come back.
+            ' Runs even when the save fails. The error is shown, and the category panel is hidden
+            ' and all toolbar buttons come back.
             pnlCategory.Visible = False
             ToolBarButton1.Visible = True
             ToolBarButton2.Visible = True

@@ -108,6 +108,17 @@ dataid:
                                 Me.dr.Item("+/-") = "+"
                                 drOther.AcceptChanges()
                                 objReadWrite.dtGrid.AcceptChanges()
+                                ' Its stored rows move under the new item too, as deleteRec moves
+                                ' children in LTValue.
+                                rec.Open("Select * From LTValue", con, 3)
+                                Do While Not rec.EOF
+                                    If rec.Fields("LTID").Value = lblLTID.Text And Val(rec.Fields("DataID").Value) = Val(drOther.Item(1)) Then
+                                        rec.Fields("ParentId").Value = Val(Me.dr.Item("NodeID"))
+                                        rec.Update()
+                                    End If
+                                    rec.MoveNext()
+                                Loop
+                                rec.Close()
                             End If
                         Next
                     ElseIf shtLevel = Val(Trim(txtIndent.Text)) Then
@@ -368,6 +379,7 @@ dataid:
             objReadWrite.selectRow(objReadWrite.tableRowIndex + 1)
             objReadWrite.isFromCell = True
         Catch ex As Exception
+            MsgBox(ex.Message)
         End Try
     End Sub
     #End Region

@@ -191,6 +191,7 @@ Partial Public Class frmItemView
             objReadWrite.selectRow(objReadWrite.tableRowIndex + 1)
             objReadWrite.isFromCell = True
         Catch ex As Exception
+            MsgBox(ex.Message)
         End Try
 
     End Sub

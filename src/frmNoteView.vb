@@ -99,9 +99,9 @@ Partial Public Class frmNoteView
                 txtNote.Text = objReadWrite.dtShowGrid.Rows(objReadWrite.tableRowIndex).Item(objReadWrite.dtGrid.Columns.Count - 1)
             End If
         Else
-            ' A note loads only for indexes above 1 and below the last row. With 10 rows in
-            ' dtGrid, indexes 2 to 8 load.
-            If objReadWrite.treeTableRowIndex < objReadWrite.dtGrid.Rows.Count - 1 And objReadWrite.treeTableRowIndex > 1 Then
+            ' A note loads for every item row; row 0 is the header. With 10 rows in dtGrid,
+            ' indexes 1 to 10 load.
+            If objReadWrite.treeTableRowIndex <= objReadWrite.dtGrid.Rows.Count And objReadWrite.treeTableRowIndex > 0 Then
                 parentID = Val(objReadWrite.flgGrid(objReadWrite.treeTableRowIndex, 0))
                 txtNote.Text = objReadWrite.flgGrid(objReadWrite.treeTableRowIndex, objReadWrite.flgGrid.Cols.Count - 1)
             End If
@@ -139,7 +139,8 @@ Partial Public Class frmNoteView
                         txtNote.Text = objReadWrite.dtShowGrid.Rows(objReadWrite.tableRowIndex).Item(objReadWrite.dtGrid.Columns.Count - 1)
                     End If
                 Else
-                    If objReadWrite.treeTableRowIndex > 0 Then
+                    ' Stepping back stops at row 1, the first item below the header.
+                    If objReadWrite.treeTableRowIndex > 1 Then
                         objReadWrite.treeTableRowIndex -= 1
                         parentID = Val(objReadWrite.flgGrid(objReadWrite.treeTableRowIndex, 0))
                         txtNote.Text = objReadWrite.flgGrid(objReadWrite.treeTableRowIndex, objReadWrite.flgGrid.Cols.Count - 1)
@@ -159,8 +160,8 @@ Partial Public Class frmNoteView
                     End If
                 Else
                     ' The tree index moves forward only when it is above 0 and below the last
-                    ' dtGrid row.
-                    If objReadWrite.treeTableRowIndex < objReadWrite.dtGrid.Rows.Count - 1 And objReadWrite.treeTableRowIndex > 0 Then
+                    ' item row, whose index is the dtGrid row count.
+                    If objReadWrite.treeTableRowIndex < objReadWrite.dtGrid.Rows.Count And objReadWrite.treeTableRowIndex > 0 Then
                         objReadWrite.treeTableRowIndex += 1
                         parentID = Val(objReadWrite.flgGrid(objReadWrite.treeTableRowIndex, 0))
                         txtNote.Text = objReadWrite.flgGrid(objReadWrite.treeTableRowIndex, objReadWrite.flgGrid.Cols.Count - 1)

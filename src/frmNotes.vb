@@ -65,7 +65,7 @@ Public Class frmNotes
 			objHome.Show()
 			Me.Close()
 		Catch ex As Exception
-
+			MsgBox(ex.Message)
 		End Try
 	End Sub
 

@@ -235,6 +235,7 @@ Partial Public Class frmReadWrite
                 objHome.display("Template")
             End If
         Catch ex As Exception
+            MsgBox(ex.Message)
             issorted = False
             If objHome.CboLstTmp.SelectedIndex = 0 Then
                 objHome.display("Lists")
@@ -358,6 +359,7 @@ line:
                 End If
             End If
         Catch ex As Exception
+            MsgBox(ex.Message)
         End Try
     End Sub
 

@@ -64,6 +64,7 @@ Partial Public Class frmReadWrite
 
       End Select
     Catch ex As Exception
+      MsgBox(ex.Message)
     End Try
   End Sub
 

@@ -512,7 +512,8 @@ Partial Public Class frmReadWrite
                         If dtShowGrid.Rows.Count > 0 Then
                             selectRow(tableRowIndex + 1)
                         End If
-                        tableRowIndex = dtShowGrid.Rows.Count - 1
+                        ' The copy is shown right after its source.
+                        tableRowIndex = tableRowIndex + 1
                         selectRow(tableRowIndex + 1)
                     Else
                         populate(ColTree)
@@ -535,6 +536,8 @@ Partial Public Class frmReadWrite
                 MsgBox("This is available only in List View ")
             End If
         Catch ex As Exception
+            enable()
+            MsgBox(ex.Message)
         End Try
         
     End Sub

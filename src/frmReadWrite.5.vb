@@ -48,7 +48,8 @@ Partial Public Class frmReadWrite
                 enable()
             End If
         Catch ex As Exception
-
+            enable()
+            MsgBox(ex.Message)
         End Try
 
     End Sub
@@ -160,6 +161,7 @@ Partial Public Class frmReadWrite
             End If
             ClearAll()
         Catch ex As Exception
+            MsgBox(ex.Message)
         End Try
     End Sub
     Public Sub deleteRec()
@@ -239,13 +241,15 @@ Partial Public Class frmReadWrite
                         If j < dtGrid.Rows.Count Then dtGrid.Rows.RemoveAt(j)
                         dtGrid.AcceptChanges()
 
+                        ' The item shown above the deleted one is selected next, or the first.
+                        Dim intShown As Integer = tableRowIndex
                         If intView = 0 Then
                             showGrid(parentid1)
                             tableRowIndex = 0
                             tableRowIndexEdit = tableRowIndex
                             If dtShowGrid.Rows.Count > 0 Then
-                                If j > 0 Then
-                                    tableRowIndex = j - 1
+                                If intShown > 0 Then
+                                    tableRowIndex = intShown - 1
                                     tableRowIndexEdit = tableRowIndex
                                 End If
 
@@ -259,8 +263,8 @@ Partial Public Class frmReadWrite
                             tableRowIndexEdit = tableRowIndex
                             If dtShowGrid.Rows.Count > 0 Then
 
-                                If j > 0 Then
-                                    tableRowIndex = j - 1
+                                If intShown > 0 Then
+                                    tableRowIndex = intShown - 1
                                     tableRowIndexEdit = tableRowIndex
                                 End If
                             End If
@@ -294,7 +298,8 @@ Partial Public Class frmReadWrite
                 End If
             End If
         Catch ex As Exception
-            ' The form is enabled again even when a delete fails partway.
+            MsgBox(ex.Message)
+            ' The form is enabled again even when a delete fails partway, and the error is shown.
             enable()
         End Try
 

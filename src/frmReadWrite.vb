@@ -169,7 +169,7 @@ Partial Public Class frmReadWrite
             blnload = False
 
         Catch ex As Exception
-
+            MsgBox(ex.Message)
 
         End Try
 
@@ -359,7 +359,7 @@ Partial Public Class frmReadWrite
             dtGrid.AcceptChanges()
 
         Catch ex As Exception
-
+            MsgBox(ex.Message)
         End Try
 
     End Sub

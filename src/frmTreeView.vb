@@ -232,6 +232,9 @@ Public Class frmTreeView
     Private Sub TreeItems_AfterCheck(ByVal sender As Object, ByVal e As System.Windows.Forms.TreeViewEventArgs) _
     Handles TreeItems.AfterCheck
         Try
+            ' Only a tap is handled here: check, checkparent and checkP set the boxes of the other
+            ' nodes and their rows themselves, and so does building the nodes.
+            If e.Action = TreeViewAction.Unknown Then Exit Sub
             Dim currNode As TreeNode
             Dim drGrid As DataRow()
             ' Tags are built as NodeID,ParentID, so Split(...)(0) is the node id. Tag "12,3" gives

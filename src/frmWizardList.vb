@@ -735,7 +735,7 @@ Public Class frmWizardList
                 Loop
 
                 dr.Item("CollumName") = strName
-                dr.Item("DataType") = strName
+                dr.Item("DataType") = Mid(dtSrc.Rows(lstSrcCol.SelectedIndex).Item("CollumName"), 5)
                 lstItem.Text = strName
                 ' GetColID is retried until the ID is used by neither table nor ColMaster. The
                 ' GoTo lines skip straight to the next try.
@@ -1045,7 +1045,8 @@ generateKey:
                     MsgBox("Please Select the column for Tree View")
                     Exit Sub
                 End If
-            ElseIf dtDes.Rows.Count > 25 Then
+            End If
+            If dtDes.Rows.Count > 25 Then
                 MsgBox("Can't Enter More Than TwentyFive Collums")
                 Exit Sub
             End If
@@ -1104,7 +1105,8 @@ generateKey:
 
     ''' <summary>
     ''' Handles OK on pnlFolder for both modes set by strEvent. An empty name reopens the panel only
-    ''' when adding a list; when renaming, the panel just closes.
+    ''' when adding a list; when renaming, the panel closes and the other panels unlock, as on
+    ''' Cancel.
     ''' </summary>
     Private Sub CmdOK_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles CmdOK.Click
         Try
@@ -1117,6 +1119,8 @@ generateKey:
                 If strEvent = "Add List" Then
                     Me.pnlFolder.Visible = True
                     MsgBox("Please Enter Name For The New List")
+                Else
+                    enable()
                 End If
                 Exit Sub
             End If
@@ -1407,10 +1411,12 @@ generateKey:
 
 
     ''' <summary>
-    ''' Returns to the column step and discards the typed name.
+    ''' Returns to the column step and discards the typed name, and on the name step the Notes
+    ''' column that cmdNextWizardCol_Click appended, which the next Next appends again.
     ''' </summary>
     Private Sub cmdCancel_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdCancel.Click
         Try
+            If strEvent = "Add List" Then dtDes.Rows.RemoveAt(dtDes.Rows.Count - 1)
             Me.pnlFolder.Visible = False
             enable()
             Me.pnlWizardColumns.Visible = True

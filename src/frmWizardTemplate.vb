@@ -88,6 +88,10 @@ Public Class frmWizardTemplate
                 MsgBox("Please Enter Name For New Template")
                 Exit Sub
             End If
+            ' Tag fields are ItemCode,LTID,IsFolder,FolderName,ParentCode,Password, so index 1 is
+            ' the source LTID. It is read before anything is written: if no list is selected, this
+            ' throws and the catch shows why, with no template made.
+            Dim sourceLTID As String = Split(TreeList.SelectedNode.Tag, ",")(1)
             objHome.addnode(txtName)
             Dim templateLTID As String
 
@@ -99,11 +103,8 @@ Public Class frmWizardTemplate
 
             rec.Close()
 
-            ' Tag fields are ItemCode,LTID,IsFolder,FolderName,ParentCode,Password, so index 1 is
-            ' the source LTID. If no node is selected, this throws and the catch ends the click
-            ' with nothing copied.
-            objHome.copy_details(Split(TreeList.SelectedNode.Tag, ",")(1), templateLTID)
-            objHome.copy_values(Split(TreeList.SelectedNode.Tag, ",")(1), templateLTID)
+            objHome.copy_details(sourceLTID, templateLTID)
+            objHome.copy_values(sourceLTID, templateLTID)
             objHome.display("Template")
             ' The home form is enabled and shown again before this dialog closes.
             objHome.enable()
@@ -111,7 +112,7 @@ Public Class frmWizardTemplate
             objHome.Show()
             Me.Close()
         Catch ex As Exception
-
+            MsgBox(ex.Message)
         End Try
     End Sub
     Private Sub cmdCancelTemplate_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdCancelTemplate.Click

@@ -6,7 +6,7 @@ Public Class CategoryTests
     Public Sub New()
         SeedEveryType()
         Exec("INSERT INTO ColMaster VALUES(21, 'Shelf', 'Category', 0); INSERT INTO Details VALUES('L2', 21, 9, 0);" &
-             "INSERT INTO CategoryMaster VALUES('L2', 21, 'Top'); update Details set OrderNo = 10 where LTID='L2' and ColID=9")
+             "INSERT INTO CategoryMaster VALUES('L2', 21, 'Front'); update Details set OrderNo = 10 where LTID='L2' and ColID=9")
         app.OpenList("Kit")
     End Sub
 
@@ -35,12 +35,13 @@ Public Class CategoryTests
         Assert.Equal({"Front", "Back", "Middle"}, Shown())
 
         app.Do(Sub() objCategory.cboCategory.SelectedIndex = 1)
-        Assert.Equal({"Top"}, Shown())
+        Assert.Equal({"Front"}, Shown())
         Assert.Equal(New Object() {"Front", "Back", "Middle"}, Column("select CategoryName from CategoryMaster where ColID=20"))
         app.Do(Sub() objCategory.lstCategory.SelectedIndex = 0)
         app.Do(Sub() objCategory.cmdCatDelete.PerformClick())
         Assert.Empty(Shown())
 
+        ' Another column's value of the same name stays.
         app.Do(Sub() objCategory.cboCategory.SelectedIndex = 0)
         Assert.Equal({"Front", "Back", "Middle"}, Shown())
         Assert.Equal(0L, Scalar("select count(*) from CategoryMaster where ColID=21"))

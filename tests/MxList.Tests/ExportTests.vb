@@ -41,6 +41,8 @@ Public Class ExportTests
         Assert.Equal(New Object() {1L, 4L, 9L}, Column("select ColID from Details where LTID='" & ltid & "' order by OrderNo"))
         Assert.Equal(New Object() {"True", "2", "low fat"}, Column("select Value from LTValue where LTID='" & ltid & "' and DataID=200 order by ColID"))
         Assert.Equal(New Object() {1L, 4L, 9L}, Column("select ColID from LTValue where LTID='" & ltid & "' and DataID=200 order by ColID"))
+        ' Each value row has its own ItemCode, the order the item view reads them in.
+        Assert.Equal(12L, Scalar("select count(distinct ItemCode) from LTValue where LTID='" & ltid & "'"))
         Assert.Contains("Export", objHome.TreeList.Nodes.Cast(Of TreeNode).Select(Function(n) n.Text))
         Assert.Null(objExportItem)
 

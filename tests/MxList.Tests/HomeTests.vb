@@ -221,4 +221,17 @@ Public Class HomeTests
         Assert.NotNull(Node(objHome.TreeTemplate, "Weekly"))
         Assert.Null(objWizardTemplate)
     End Sub
+
+    <Fact>
+    Public Sub TemplateFromListWithNoListMakesNothing()
+        app.Do(Sub() objHome.CboLstTmp.SelectedIndex = 1)
+        app.Do(Sub()
+                   objHome.MenuItem19.PerformClick()
+                   objWizardTemplate.txtName.Text = "Weekly"
+                   objWizardTemplate.cmdNewTemplate.PerformClick()
+               End Sub)
+        Assert.Equal(2, Running.Messages.Count)
+        Assert.Equal(0L, Scalar("select count(*) from Master where FolderName='Weekly'"))
+        Assert.NotNull(objWizardTemplate)
+    End Sub
 End Class

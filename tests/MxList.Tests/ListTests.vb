@@ -91,10 +91,13 @@ Public Class ListTests
     <Fact>
     Public Sub DuplicateCopiesTheSelectedItemInListViewOnly()
         app.OpenList("Shopping")
-        app.Tap(2, 5)
+        app.Tap(1, 5)
         app.Do(Sub() objReadWrite.MenuItem4.PerformClick())
-        Assert.Equal({"Milk", "Bread", "Bread"}, app.GridColumn(5))
-        Assert.Equal(New Object() {"False", "Bread", "0", ""}, Column("select Value from LTValue where LTID='L1' and DataID=401 order by ItemCode"))
+        Assert.Equal({"Milk", "Milk", "Bread"}, app.GridColumn(5))
+        Assert.Equal(New Object() {"False", "Milk", "1", ""}, Column("select Value from LTValue where LTID='L1' and DataID=401 order by ItemCode"))
+        ' The copy is the item selected next.
+        Assert.Equal(1, objReadWrite.tableRowIndex)
+        Assert.True(objReadWrite.flgGrid.Rows(2).Selected)
 
         ' Inside a level, the copy shows beside its original.
         app.Tap(1, 3)
@@ -129,6 +132,19 @@ Public Class ListTests
         app.Press(objReadWrite.ToolBar1, objReadWrite.ToolBarButton4)
         Assert.Equal(New Object() {0L}, Rows("select distinct ParentID from LTValue where DataID in (200, 400)").Rows.Cast(Of DataRow).Select(Function(r) r(0)).ToArray())
         Assert.Equal({"Skimmed", "Rye"}, app.GridColumn(5).OrderByDescending(Function(s) s).ToArray())
+    End Sub
+
+    <Fact>
+    Public Sub DeleteInsideALevelSelectsTheItemAbove()
+        Exec("INSERT INTO LTValue SELECT ItemCode + 100, 500, LTID, ColID, CASE WHEN ColID = 6 THEN 'Whole' ELSE Value END, Ident, ParentID FROM LTValue WHERE DataID = 200")
+        app.OpenList("Shopping")
+        app.Tap(1, 3)
+        app.Tap(2, 5)
+        Running.Answers.Enqueue("Yes")
+        app.Press(objReadWrite.ToolBar1, objReadWrite.ToolBarButton4)
+        Assert.Equal({"Skimmed"}, app.GridColumn(5))
+        Assert.Equal(0, objReadWrite.tableRowIndex)
+        Assert.True(objReadWrite.flgGrid.Rows(1).Selected)
     End Sub
 
     ''' <summary>Bread is done, and Eggs (500) is a third item at the top.</summary>

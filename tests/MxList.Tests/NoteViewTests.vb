@@ -47,6 +47,22 @@ Public Class NoteViewTests
     End Sub
 
     <Fact>
+    Public Sub InTheTreeEachItemShowsItsNoteAndPreviousStopsAtTheFirst()
+        app.Do(Sub() objReadWrite.PictureBoxViews_Click(Nothing, EventArgs.Empty))
+        app.Tap(3, 5)
+        app.Do(Sub() objReadWrite.CboViews.SelectedIndex = 3)
+        Dim nv As frmNoteView = objNoteView
+        Assert.Equal("fresh", nv.txtNote.Text)
+        For Each time As Integer In {1, 2, 3}
+            app.Press(nv.ToolBar1, nv.ToolBarButton2)
+        Next
+        Assert.Equal(1, objReadWrite.treeTableRowIndex)
+        app.Press(nv.ToolBar1, nv.ToolBarButton3)
+        Assert.Equal("low fat", nv.txtNote.Text)
+        Assert.Equal("fresh", Note(300))
+    End Sub
+
+    <Fact>
     Public Sub PreviousInsideALevelShowsTheNoteOfTheItemThere()
         app.Do(Sub() objHome.previousList = "")
         app.Press(objReadWrite.ToolBar1, objReadWrite.ToolBarButton1)

@@ -91,11 +91,18 @@ Public NotInheritable Class Running
     ''' the focus first, then the mouse down, the click and the selection, and the mouse up.
     ''' </summary>
     Public Sub TapNode(ByVal tree As TreeView, ByVal name As String)
+        Dim node As TreeNode = Nothing
+        [Do](Sub() node = tree.Nodes.Cast(Of TreeNode).First(Function(n) n.Text = name))
+        TapNode(node, 2)
+    End Sub
+
+    ''' <summary>Taps a node x pixels right of its text's left edge; its check box lies left of it.</summary>
+    Public Sub TapNode(ByVal node As TreeNode, ByVal x As Integer)
         [Do](Sub()
-                 Dim b As Drawing.Rectangle = tree.Nodes.Cast(Of TreeNode).First(Function(n) n.Text = name).Bounds
-                 Dim at As New IntPtr((b.Top + 2) << 16 Or (b.Left + 2))
+                 Dim b As Drawing.Rectangle = node.Bounds
+                 Dim at As New IntPtr((b.Top + 2) << 16 Or (b.Left + x))
                  For Each msg As Integer In {&H201, &H202}
-                     Send(tree, msg, New IntPtr(1), at)
+                     Send(node.TreeView, msg, New IntPtr(1), at)
                  Next
              End Sub)
     End Sub

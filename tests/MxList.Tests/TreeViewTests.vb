@@ -13,6 +13,11 @@ Public Class TreeViewTests
         app.Dispose()
     End Sub
 
+    ''' <summary>Taps the check box of a node.</summary>
+    Private Sub Tick(ByVal node As TreeNode)
+        app.TapNode(node, -9)
+    End Sub
+
     <Fact>
     Public Sub CheckExpandCollapseAndDeleteCheckedItems()
         app.Do(Sub() objReadWrite.MenuItem9.PerformClick())
@@ -34,11 +39,9 @@ Public Class TreeViewTests
         Assert.False(items.Nodes(0).IsExpanded)
 
         app.Do(Sub() items.SelectedNode = items.Nodes(1))
-        app.Do(Sub()
-                   items.Nodes(0).Checked = True
-                   items.Nodes(0).Nodes(1).Checked = True
-                   items.Nodes(1).Nodes(0).Checked = True
-               End Sub)
+        app.Do(Sub() items.ExpandAll())
+        Tick(items.Nodes(0))
+        Tick(items.Nodes(1).Nodes(0))
         Assert.Equal(True, objReadWrite.dtGrid.Select("NodeID=100")(0)("Done"))
         ' Delete Checked Items takes every checked item, at every level.
         Running.Answers.Enqueue("Yes")
@@ -46,8 +49,21 @@ Public Class TreeViewTests
         Assert.Equal(New Object() {300L, 450L}, Column("select distinct DataID from LTValue order by DataID"))
         Assert.Equal(1, items.Nodes.Count)
 
-        app.Do(Sub() items.Nodes(0).Checked = True)
+        Tick(items.Nodes(0))
         app.Press(objTreeView.ToolBar1, objTreeView.ToolBarButton1)
         Assert.Equal("True", Scalar("select Value from LTValue where DataID=300 and ColID=1"))
+    End Sub
+
+    <Fact>
+    Public Sub TickingAnItemTicksEachOfItsChildren()
+        app.Do(Sub() objReadWrite.CboViews.SelectedIndex = 1)
+        Dim items As TreeView = objTreeView.TreeItems
+        app.Do(Sub()
+                   items.SelectedNode = items.Nodes(1)
+                   items.ExpandAll()
+               End Sub)
+        Tick(items.Nodes(1))
+        Assert.Equal({True, True, True}, {items.Nodes(1).Checked, items.Nodes(1).Nodes(0).Checked, items.Nodes(1).Nodes(1).Checked})
+        Assert.Equal(New Object() {True, True, True}, objReadWrite.dtGrid.Select("NodeID in (300, 400, 450)").Select(Function(r) r("Done")).ToArray())
     End Sub
 End Class

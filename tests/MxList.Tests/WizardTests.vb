@@ -82,4 +82,52 @@ Public Class WizardTests
         Assert.Equal(New Object() {"0", "Pack", "", ""}, Column("select Value from LTValue where LTID='" & ltid & "' and DataID=100 order by ColID"))
         Assert.Contains("Trip", objHome.TreeList.Nodes.Cast(Of TreeNode).Select(Function(n) n.Text))
     End Sub
+
+    <Fact>
+    Public Sub ANewTypeTwiceABlankRenameAndANameCancelled()
+        app.Do(Sub() objHome.CmdNew.PerformClick())
+        Dim wz As frmWizardList = objWizardList
+        app.Do(Sub() wz.cmdNextWizard.PerformClick())
+        Dim newString As Integer = CType(wz.lstSrcCol.DataSource, DataTable).Rows.Cast(Of DataRow).ToList().FindIndex(Function(r) CStr(r("CollumName")) = "New String")
+        app.Do(Sub()
+                   Tap(wz.cboTree, 1)
+                   For Each time As Integer In {1, 2}
+                       wz.lstSrcCol.SelectedIndex = newString
+                       wz.cmdSrcDes.PerformClick()
+                   Next
+               End Sub)
+        ' A blank name when renaming a column closes the panel and the wizard goes on.
+        app.Do(Sub()
+                   wz.cmdColumnDetails.PerformClick()
+                   wz.txtName.Text = ""
+                   wz.CmdOK.PerformClick()
+               End Sub)
+        Assert.True(wz.pnlWizardColumns.Enabled)
+        ' Cancel on the name step, then Next again: the list still gets one Notes column.
+        app.Do(Sub()
+                   wz.cmdNextWizardCol.PerformClick()
+                   wz.cmdCancel.PerformClick()
+                   wz.cmdNextWizardCol.PerformClick()
+                   wz.txtName.Text = "Trip"
+                   wz.CmdOK.PerformClick()
+               End Sub)
+        Dim ltid As String = CStr(Scalar("select LTID from Master where FolderName='Trip'"))
+        Assert.Equal(New Object() {9L}, Column("select ColID from Details where LTID='" & ltid & "' and OrderNo > 3"))
+        Assert.Equal(New Object() {"String", "String"}, Column("select DataType from ColMaster where CollumName in ('String', 'String1')"))
+    End Sub
+
+    <Fact>
+    Public Sub NoMoreThanTwentyFiveColumns()
+        For c As Integer = 30 To 53
+            Exec("INSERT INTO ColMaster VALUES(" & c & ", 'Extra " & c & "', 'String', 0); INSERT INTO Details VALUES('Template1', " & c & ", " & c & ", 0)")
+        Next
+        app.Do(Sub() objHome.CmdNew.PerformClick())
+        Dim wz As frmWizardList = objWizardList
+        app.Do(Sub()
+                   wz.cmdNextWizard.PerformClick()
+                   wz.cmdNextWizardCol.PerformClick()
+               End Sub)
+        Assert.Equal("Can't Enter More Than TwentyFive Collums", Running.Messages.Last())
+        Assert.True(wz.pnlWizardColumns.Visible)
+    End Sub
 End Class
