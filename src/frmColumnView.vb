@@ -455,7 +455,7 @@ Public Class frmColumnView
             ' Columns in the old strColID but not in the new one have been dropped. For a dropped
             ' Category column, this list's CategoryMaster rows are deleted.
             For intI = 0 To Split(objReadWrite.strColID, ",").Length - 2
-                If InStr(strColID, Split(objReadWrite.strColID, ",")(intI)) = 0 Then
+                If InStr("," & strColID & ",", "," & Split(objReadWrite.strColID, ",")(intI) & ",") = 0 Then
                     rec.Open("Select DataType From ColMaster Where ColId=" & Val(Split(objReadWrite.strColID, ",")(intI)) & " ", con)
                     If rec.Fields(0).ToString = "Category" Then
                         cmd = New AdoceCommand("Delete From CategoryMaster where LTID='" & Replace(Trim(objReadWrite.lblLTID.Text), "'", "''") & "' and ColID= " & Val(Split(objReadWrite.strColID, ",")(intI)) & " ", con)
@@ -653,6 +653,7 @@ Again1:
                 lstCollumn.Focus()
                 CboViews.Enabled = True
             Catch ex As Exception
+                MsgBox(ex.Message)
             End Try
         Finally
             ' Restores the toolbar buttons hidden when the panel opened, on every path, including

@@ -288,6 +288,7 @@ Public Class frmExportItem
                                     recCat.Update()
                                     recMaster.MoveNext()
                                 Next
+                                recCat.Close()
                             End If
                             recMaster.Close()
                         End If

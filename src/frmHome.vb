@@ -685,6 +685,8 @@ Partial Public Class frmHome
                     Next
                 End If
             End With
+            rs.Close()
+            rs1.Close()
         Catch ex As Exception
 
         End Try

@@ -249,6 +249,7 @@ Partial Public Class frmItemView
                     If checkControls(str) = True Then editRow(str)
             End Select
         Catch ex As Exception
+            MsgBox(ex.Message)
         End Try
     End Sub
 

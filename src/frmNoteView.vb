@@ -123,7 +123,7 @@ Partial Public Class frmNoteView
 
     Private Sub ToolBar1_ButtonClick(ByVal sender As Object, ByVal e As System.Windows.Forms.ToolBarButtonClickEventArgs) Handles ToolBar1.ButtonClick
 
-        ' Any exception from a step is caught and dropped, so the form stays open.
+        ' Any exception from a step is caught and its message shown, and the form stays open.
         Try
             If e.Button Is ToolBarButton1 Then
                 objReadWrite.doneList()
@@ -170,6 +170,7 @@ Partial Public Class frmNoteView
                 objReadWrite.calledFrom = "Next"
             End If
         Catch ex As Exception
+            MsgBox(ex.Message)
         End Try
     End Sub
 

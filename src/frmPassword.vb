@@ -125,7 +125,7 @@ Public Class frmPassword
             objHome.Show()
             Me.Close()
         Catch ex As Exception
-
+            MsgBox(ex.Message)
         End Try
 
     End Sub
@@ -199,7 +199,7 @@ Public Class frmPassword
                 End If
             End If
         Catch ex As Exception
-
+            MsgBox(ex.Message)
         End Try
 
     End Sub

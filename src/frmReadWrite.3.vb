@@ -97,7 +97,7 @@ Partial Public Class frmReadWrite
         Case 1
 
           enableMenu()
-          If Split(strTree, ",").Length <= 0 Then
+          If strTree.Length = 0 Then
             MsgBox("Treeview for this list is not permissible")
             Exit Sub
           End If
@@ -175,6 +175,7 @@ Partial Public Class frmReadWrite
           objHome.enable()
       End Select
     Catch ex As Exception
+      MsgBox(ex.Message)
     End Try
   End Sub
 
@@ -284,7 +285,7 @@ Partial Public Class frmReadWrite
         dtGrid.AcceptChanges()
       End If
     Catch ex As Exception
-
+      MsgBox(ex.Message)
     End Try
   End Sub
 

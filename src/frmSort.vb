@@ -190,6 +190,7 @@ Public Class frmSort
             objReadWrite.Show()
             objReadWrite.BringToFront()
         Catch ex As Exception
+            MsgBox(ex.Message)
         End Try
     End Sub
     ''' <summary>
@@ -317,6 +318,7 @@ Public Class frmSort
             objReadWrite.Show()
             objReadWrite.BringToFront()
         Catch ex As Exception
+            MsgBox(ex.Message)
         End Try
     End Sub
     Private Sub cmdSortCancel_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdSortCancel.Click

@@ -931,6 +931,7 @@ generateKey:
                     If iItem.Index = dtDes.Rows.Count - 1 Then
                         dtDes.Rows.Add(dr)
                         cboTree.Items.Add(lstItem)
+                        j += 1
                     Else
                         ' j advances so that successive columns keep their source order below the
                         ' selected item.
