@@ -66,22 +66,9 @@ Public Class ItemViewTests
     End Sub
 
     <Fact>
-    Public Sub ANewItemAboveADeeperChildTakesItAlsoInTheDatabase()
+    Public Sub ANewChildIsNamedByItsParentAndTakesItsDeeperChildren()
+        ' Poles (200) sits under Tent two levels deeper.
         Exec("INSERT INTO LTValue SELECT ItemCode + 20, 200, LTID, ColID, CASE ColID WHEN 6 THEN 'Poles' ELSE Value END, 2, 100 FROM LTValue WHERE DataID = 100")
-        app.OpenList("Kit")
-        app.Press(objReadWrite.ToolBar1, objReadWrite.ToolBarButton2)
-        Dim iv As frmItemView = objItemView
-        app.Do(Sub()
-                   Field(Of TextBox())(iv, "txtBox")(5).Text = "Pegs"
-                   iv.cmdIncreaseIndent.PerformClick()
-               End Sub)
-        app.Press(iv.ToolBar1, iv.ToolBarButton2)
-        Dim id As Object = Scalar("select DataID from LTValue where LTID='L2' and Value='Pegs'")
-        Assert.Equal(New Object() {id}, Column("select distinct ParentID from LTValue where DataID=200"))
-    End Sub
-
-    <Fact>
-    Public Sub AChildIsNamedInTheNavigationByItsParentsTreeColumn()
         app.OpenList("Kit")
         app.Press(objReadWrite.ToolBar1, objReadWrite.ToolBarButton2)
         Dim iv As frmItemView = objItemView
@@ -91,6 +78,9 @@ Public Class ItemViewTests
                End Sub)
         app.Press(iv.ToolBar1, iv.ToolBarButton1)
         Assert.Equal("2. Tent", objReadWrite.dtCombo.Rows(1)("Name"))
+        ' Pegs, one level below Tent, takes Poles also in the database.
+        Dim id As Object = Scalar("select DataID from LTValue where LTID='L2' and Value='Pegs'")
+        Assert.Equal(New Object() {id}, Column("select distinct ParentID from LTValue where DataID=200"))
     End Sub
 
     <Fact>
