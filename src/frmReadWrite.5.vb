@@ -298,9 +298,9 @@ Partial Public Class frmReadWrite
                 End If
             End If
         Catch ex As Exception
-            MsgBox(ex.Message)
             ' The form is enabled again even when a delete fails partway, and the error is shown.
             enable()
+            MsgBox(ex.Message)
         End Try
 
     End Sub
