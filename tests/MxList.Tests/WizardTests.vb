@@ -20,6 +20,11 @@ Public Class WizardTests
         Next
     End Sub
 
+    ''' <summary>The place of a column among the wizard's available columns.</summary>
+    Private Shared Function SourceIndex(ByVal wz As frmWizardList, ByVal name As String) As Integer
+        Return CType(wz.lstSrcCol.DataSource, DataTable).Rows.Cast(Of DataRow).ToList().FindIndex(Function(r) CStr(r("CollumName")) = name)
+    End Function
+
     <Fact>
     Public Sub ChooseOrderAndNameTheColumnsOfTheNewList()
         app.Do(Sub() objHome.CmdNew.PerformClick())
@@ -43,7 +48,7 @@ Public Class WizardTests
                    wz.lstSrcCol.SelectedIndex = 0
                    wz.cmdSrcDes.PerformClick()
                End Sub)
-        Dim category As Integer = CType(wz.lstSrcCol.DataSource, DataTable).Rows.Cast(Of DataRow).ToList().FindIndex(Function(r) CStr(r("CollumName")) = "New Category")
+        Dim category As Integer = SourceIndex(wz, "New Category")
         app.Do(Sub()
                    Tap(wz.cboTree, 2)
                    wz.lstSrcCol.SelectedIndex = category
@@ -88,7 +93,7 @@ Public Class WizardTests
         app.Do(Sub() objHome.CmdNew.PerformClick())
         Dim wz As frmWizardList = objWizardList
         app.Do(Sub() wz.cmdNextWizard.PerformClick())
-        Dim newString As Integer = CType(wz.lstSrcCol.DataSource, DataTable).Rows.Cast(Of DataRow).ToList().FindIndex(Function(r) CStr(r("CollumName")) = "New String")
+        Dim newString As Integer = SourceIndex(wz, "New String")
         app.Do(Sub()
                    Tap(wz.cboTree, 1)
                    For Each time As Integer In {1, 2}
