@@ -3,7 +3,7 @@ Option Explicit On
 Imports InTheHand.Data.Adoce
 Imports InTheHand.AdoceNet
 Imports System.Drawing
-Imports C1.CF
+Imports C1.Win
 
 Module Module3
     Private cmd As AdoceCommand

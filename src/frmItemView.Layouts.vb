@@ -1,8 +1,3 @@
-Imports MxList.DataObjects
-Imports MxList.AppDefs
-Imports MxList.AppDefs.IDs
-
-
 Partial Public Class frmItemView
     Inherits System.Windows.Forms.Form
 

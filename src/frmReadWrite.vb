@@ -1,5 +1,5 @@
 Imports InTheHand.AdoceNet
-Imports C1.CF.C1FlexGrid
+Imports C1.Win.C1FlexGrid
 Partial Public Class frmReadWrite
    Inherits System.Windows.Forms.Form
 

@@ -1,6 +1,5 @@
 Imports System.Data
 Imports System.Data.SqlClient
-Imports InTheHand.Data.SqlServerCe
 Imports System.Data.SqlDbType
 ''' <summary>
 ''' Sort dialog for the main grid. It sorts objReadWrite.dtGrid in place, then redraws the grid or
