@@ -202,7 +202,6 @@ Public Class frmCategory
     End Sub
     Private Sub cboCategory_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cboCategory.SelectedIndexChanged
         Dim cmddeli As AdoceCommand
-        Dim rsi As AdoceDataReader
         Try
             ' populate sets blnload while it binds the combo, which raises this event. Without the
             ' guard, the first binding would delete stored values before any list existed to write

@@ -18,7 +18,7 @@ Partial Public Class frmReadWrite
         Dim arRCName As DataRow()
         Dim drSearch As DataRow
         Dim arSearch As DataRow()
-        Dim i, intUnit, intCount, j As Integer
+        Dim intUnit, intCount, j As Integer
 
         arRCName = dtGrid.Select("ParentID=" & index & " ")
 
@@ -119,8 +119,8 @@ Partial Public Class frmReadWrite
 	
 	Private Sub flgGrid_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles flgGrid.Click
 	
-        Dim i, intCol, intUnit, intparent, intCount, intChild As Integer
-        Dim drFinal, drChild As DataRow
+        Dim i, intCol, intparent, intChild As Integer
+        Dim drChild As DataRow
         Dim arFinal, arChild As DataRow()
 
         Const row_start As Integer = 1

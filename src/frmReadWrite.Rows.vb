@@ -147,7 +147,6 @@ Partial Public Class frmReadWrite
             ' then returns Nothing.
             For intI = 4 To dt.Columns.Count - 2
                 chk(j) = IIf(IsDBNull(dt.Rows(rownum)(intI)), "", dt.Rows(rownum)(intI))
-                Dim str As String = chk(j)
                 j = j + 1
             Next
             Return chk

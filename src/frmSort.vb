@@ -199,7 +199,7 @@ Public Class frmSort
     ''' ascending.
     ''' </summary>
     Private Sub sort(ByVal colIndex As Integer, ByVal isAsc As Boolean)
-        Dim inI, inX, c, d As Integer
+        Dim inI, inX, c As Integer
         Dim dr As System.Data.DataRow
         Dim strX As String
         Dim dtSort As New DataTable

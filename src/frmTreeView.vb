@@ -125,7 +125,7 @@ Public Class frmTreeView
         cboTree.Refresh()
         Dim lItem As ListViewItem
         Dim c As Integer
-        Dim n, totalNumberOfcolumns As Long
+        Dim totalNumberOfcolumns As Long
         Dim drGrid As DataRow()
         Dim origName As String
 
@@ -158,11 +158,10 @@ Public Class frmTreeView
         '  remove any colums you are NOT going to use on tree, assume will use all
         '   remove ViewSeq, Nodeid, ParentID, the last check box which is always last
         '   from the datatable. All of these are permanent columns.
-        Const C1 As Integer = 1
         ' Order matters. The last column goes first, while dtTree still has as many columns as
         ' dtGrid. Then index 2 is removed twice, which drops the columns first at 2 and 3. Columns
         ' 0 and 1 stay, and every text loop starts at 2, so they are never shown.
-        dtTree.Columns.RemoveAt(objReadWrite.dtGrid.Columns.Count - C1)
+        dtTree.Columns.RemoveAt(objReadWrite.dtGrid.Columns.Count - 1)
         dtTree.Columns.RemoveAt(2)
         dtTree.Columns.RemoveAt(2)
 
@@ -235,7 +234,6 @@ Public Class frmTreeView
             ' Only a tap is handled here: check, checkparent and checkP set the boxes of the other
             ' nodes and their rows themselves, and so does building the nodes.
             If e.Action = TreeViewAction.Unknown Then Exit Sub
-            Dim currNode As TreeNode
             Dim drGrid As DataRow()
             ' Tags are built as NodeID,ParentID, so Split(...)(0) is the node id. Tag "12,3" gives
             ' the filter "NodeId=12".
@@ -272,7 +270,7 @@ Public Class frmTreeView
     ''' </summary>
     Private Sub TreeItems_AfterSelect(ByVal sender As Object, ByVal e As System.Windows.Forms.TreeViewEventArgs) _
         Handles TreeItems.AfterSelect
-        Dim var, str1 As String
+        Dim var As String
         Dim curarr, drarr As DataRow()
         Dim i, n As Integer
         Dim trNode As TreeNode
@@ -384,7 +382,6 @@ Public Class frmTreeView
     ''' </summary>
     Private Sub checkparent(ByVal trNode As TreeNode)
         Dim tNode As TreeNode
-        Dim Val1 As Boolean
         Dim drGrid As DataRow()
         Dim I As Integer
         Dim allChecked As Boolean = True
@@ -457,11 +454,11 @@ Public Class frmTreeView
         '
         '   initialization similar to populate 
         '
-        Dim n, totalNumberOfcolumns As Long
+        Dim n As Long
         Dim trNode As TreeNode
         Dim var As String
         Dim origName As String
-        Dim curNode, curarr, drarr As DataRow()
+        Dim curNode, curarr As DataRow()
         Dim i As Integer
         Dim trn As TreeNode
         '  clear out the 'Global use' datatable DtTree
@@ -472,8 +469,7 @@ Public Class frmTreeView
             '  remove any colums you are NOT going to use on tree, assume will use all
             '   remove ViewSeq, Nodeid, ParentID, the last check box which is always last
             '   from the datatable. All of these are permanent columns.
-            Const C1 As Integer = 1
-            dtTree.Columns.RemoveAt(objReadWrite.dtGrid.Columns.Count - C1)
+            dtTree.Columns.RemoveAt(objReadWrite.dtGrid.Columns.Count - 1)
             dtTree.Columns.RemoveAt(2)
             dtTree.Columns.RemoveAt(2)
 
@@ -570,7 +566,7 @@ Public Class frmTreeView
     Private Sub refreshTree(ByVal node As TreeNode)
         Dim trNode, trn As TreeNode
         Dim var As String
-        Dim curarr, drarr As DataRow()
+        Dim curarr As DataRow()
         Dim i As Integer
         ' added to actually read and write the content of data to the screen
         '  All we need to do is call the function -- it is recursive
