@@ -95,7 +95,7 @@ Partial Public Class frmTreeView
         '
         'Panel1
         '
-        Me.Panel1.BackColor = System.Drawing.Color.FromArgb(CType(CType(0, Byte), Byte), CType(CType(48, Byte), Byte), CType(CType(156, Byte), Byte))
+        Me.Panel1.BackColor = System.Drawing.Color.FromArgb(0, 48, 156)
         Me.Panel1.Controls.Add(Me.CboViews)
         Me.Panel1.Controls.Add(Me.lblListName)
         Me.Panel1.Location = New System.Drawing.Point(-2, 1)
