@@ -69,7 +69,7 @@ Public Class frmClearColumns
                 Next
                 ' Quotes in the list ID are doubled for the SQL text. The column ID goes through
                 ' Val, so non-numeric text becomes 0.
-                rec.Open("Select Value From LTValue Where LTID='" + Replace(objReadWrite.lblLTID.Text, "'", "''") + "' And ColID=" & Val(Split(objReadWrite.strColID, ",")(lstClearColumn.SelectedIndex)) & " ", con, 3)
+                rec.Open("Select Value From LTValue Where LTID='" + Replace(objReadWrite.lblLTID.Text, "'", "''") + "' And ColID=" & Val(Split(objReadWrite.strColID, ",")(lstClearColumn.SelectedIndex)) & " ", con, LockType.Optimistic)
                 If rec.Count > 0 Then
                     rec.MoveFirst()
                     For intJ = 0 To rec.Count - 1

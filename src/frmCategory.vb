@@ -214,7 +214,7 @@ Public Class frmCategory
                 cmddeli = New AdoceCommand("Delete From CategoryMaster Where ColID=" & Val(dtcbo.Rows.Item(previousindex).Item(1)) & "  and LTID='" & Replace(Trim(objReadWrite.lblLTID.Text), "'", "''") & "' ", con)
                 cmddeli.ExecuteNonQuery()
                 rec = New Recordset
-                rec.Open("Select * from CategoryMaster", con, LockType.adLockOptimistic)
+                rec.Open("Select * from CategoryMaster", con, LockType.Optimistic)
                 j = Val(dtcbo.Rows.Item(previousindex).Item(1))
                 For intI = 0 To lstCategory.Items.Count - 1
                     ' Selecting each item in turn is how its text is read through
@@ -307,7 +307,7 @@ Public Class frmCategory
                 pnlValue.Visible = False
                 rec = New Recordset
                 ' The whole table is opened only to append one row.
-                rec.Open("Select * from CategoryMaster", con, LockType.adLockOptimistic)
+                rec.Open("Select * from CategoryMaster", con, LockType.Optimistic)
                 rec.AddNew()
                 rec.Fields("CategoryName").Value = Trim(txtCatVal.Text)
                 ' The value is stored under the column currently shown in the combo, which is then

@@ -371,7 +371,7 @@ Public Class frmColumnView
 
             Dim strTree As String = ""
             Dim strTreeIsDefault As String = ""
-            rec.Open("Select * from Details", con, LockType.adLockOptimistic)
+            rec.Open("Select * from Details", con, LockType.Optimistic)
             j = 0
             For intI = 0 To lstCollumn.Items.Count - 1
                 If lstCollumn.Items(intI).Checked = True Then
@@ -632,7 +632,7 @@ Again1:
                         End If
 
                         ' The list's category values follow the column to its new ColID.
-                        rec.Open("Select * From CategoryMaster", con, LockType.adLockOptimistic)
+                        rec.Open("Select * From CategoryMaster", con, LockType.Optimistic)
                         Do While Not rec.EOF
                             If rec.Fields("LTID").Value = Trim(objReadWrite.lblLTID.Text) And rec.Fields("ColID").Value = dtCol.Rows(lstCollumn.FocusedItem.Index)("ColID") Then
                                 rec.Fields("ColID").Value = temp

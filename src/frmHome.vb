@@ -468,7 +468,7 @@ Partial Public Class frmHome
                 j = 1
             End If
             rec.Close()
-            rec.Open("Select IsFolder,FolderName,ParentCode,ItemCode,IsTemplate,LTID,Notes,Password From Master ", con, LockType.Locktype_Optimistic)
+            rec.Open("Select IsFolder,FolderName,ParentCode,ItemCode,IsTemplate,LTID,Notes,Password From Master ", con, LockType.Optimistic)
             If CboLstTmp.SelectedIndex = 0 Then
                 tree = TreeList
                 status = False
@@ -539,7 +539,7 @@ Partial Public Class frmHome
             dataReader = com.ExecuteReader()
             dataReader.Close()
 
-            rs1.Open("Select ItemCode,LTID,Foldername From Master where ParentCode=" & ItemCode & " ", con, LockType.Locktype_ReadOnly)
+            rs1.Open("Select ItemCode,LTID,Foldername From Master where ParentCode=" & ItemCode & " ", con, LockType.[ReadOnly])
             If rs1.Count > 0 Then
                 rs1.MoveFirst()
                 For childIndex As Integer = 0 To rs1.Count - 1
@@ -566,7 +566,7 @@ Partial Public Class frmHome
             End If
             ' The row is matched on both ItemCode and LTID, and ItemCode must fit Int16. If
             ' nothing matches, the exception is swallowed and the name stays as it was.
-            rec.Open("Select FolderName from Master where ItemCode = " & Convert.ToInt16(Split(tree.SelectedNode.Tag, ",")(0)) & " and LTID='" & Split(tree.SelectedNode.Tag, ",")(1) & "' ", con, LockType.Locktype_Optimistic)
+            rec.Open("Select FolderName from Master where ItemCode = " & Convert.ToInt16(Split(tree.SelectedNode.Tag, ",")(0)) & " and LTID='" & Split(tree.SelectedNode.Tag, ",")(1) & "' ", con, LockType.Optimistic)
             With rec
                 .Fields("FolderName").Value = Trim(txtName.Text)
                 .Update()
@@ -611,7 +611,7 @@ Partial Public Class frmHome
         Dim rs1 As New Recordset
         Try
             rs.Open("select * from Details where LTID='" & Trim(SrcLTid) & "' ", con)
-            rs1.Open("select * from Details ", con, LockType.Locktype_Optimistic)
+            rs1.Open("select * from Details ", con, LockType.Optimistic)
             If rs.Count = 0 Then Exit Sub
             rs.MoveFirst()
             With rs1
@@ -649,7 +649,7 @@ Partial Public Class frmHome
             End If
             rs.Close()
             rs.Open("select * from LTValue where LTID='" & SrcLTid & "' order by ItemCode,DataID asc", con)
-            rs1.Open("select * from LTValue ", con, LockType.Locktype_Optimistic)
+            rs1.Open("select * from LTValue ", con, LockType.Optimistic)
             With rs1
                 If rs.Count > 0 Then
                     rs.MoveFirst()
@@ -671,7 +671,7 @@ Partial Public Class frmHome
             rs.Close()
             rs1.Close()
             rs.Open("select * from CategoryMaster where LTID='" & SrcLTid & "' ", con)
-            rs1.Open("select * from CategoryMaster ", con, LockType.Locktype_Optimistic)
+            rs1.Open("select * from CategoryMaster ", con, LockType.Optimistic)
             With rs1
                 If rs.Count > 0 Then
                     rs.MoveFirst()
@@ -1053,7 +1053,7 @@ Partial Public Class frmHome
                 rec.MoveLast()
                 strEvent = rec.Fields("LTID").ToString
                 rec.Close()
-                rec.Open("Select * from Details", con, LockType.Locktype_Optimistic)
+                rec.Open("Select * from Details", con, LockType.Optimistic)
                 ' A new template starts with three Details rows: ColID 1 at OrderNo 0, ColID 6
                 ' at OrderNo 1 marked as default, and the Notes column 9 last.
                 With rec
@@ -1099,7 +1099,7 @@ Partial Public Class frmHome
                 rec.MoveLast()
                 strEvent = rec.Fields("LTID").ToString
                 rec.Close()
-                rec.Open("Select * from Details", con, LockType.Locktype_Optimistic)
+                rec.Open("Select * from Details", con, LockType.Optimistic)
                 With rec
                     ' Each dtDes row becomes a Details row whose OrderNo is its position in dtDes.
                     ' A COlMaster row is added only when no row with that ColID exists yet.
@@ -1110,7 +1110,7 @@ Partial Public Class frmHome
                         .Fields("OrderNO").Value = intI
                         .Fields("IsDefault").Value = dtDes.Rows(intI).Item("IsDefault")
                         .Update()
-                        rs1.Open("select * from COlMaster where COlID= " & CInt(dtDes.Rows(intI).Item("ColId")) & " ", con, LockType.Locktype_Optimistic)
+                        rs1.Open("select * from COlMaster where COlID= " & CInt(dtDes.Rows(intI).Item("ColId")) & " ", con, LockType.Optimistic)
                         If rs1.Count <= 0 Then
                             rs1.AddNew()
                             rs1.Fields("ColId").Value = Val(dtDes.Rows(intI).Item("COLID"))
@@ -1131,7 +1131,7 @@ Partial Public Class frmHome
                         rec.Open("Select * From CategoryMaster Where LTID='" & Split(TreeTemplate.SelectedNode.Tag, ",")(1) & "' and ColID= " & dtDes.Rows(intI).Item("ColID") & " ", con)
                         If rec.Count > 0 Then
                             rec.MoveFirst()
-                            rs1.Open("select * from CategoryMaster", con, LockType.Locktype_Optimistic)
+                            rs1.Open("select * from CategoryMaster", con, LockType.Optimistic)
                             While Not rec.EOF
                                 rs1.AddNew()
                                 rs1.Fields("LTID").Value = strEvent
@@ -1153,7 +1153,7 @@ Partial Public Class frmHome
                     rec.MoveLast()
                     j = rec.Fields(0).Value + 1
                     rec.Close()
-                    rec.Open("Select * from LTValue where LTID='" & Split(TreeTemplate.SelectedNode.Tag, ",")(1) & "' order by DataID,ItemCode asc", con, LockType.Locktype_ReadOnly)
+                    rec.Open("Select * from LTValue where LTID='" & Split(TreeTemplate.SelectedNode.Tag, ",")(1) & "' order by DataID,ItemCode asc", con, LockType.[ReadOnly])
                     If rec.Count > 0 Then
                         rec.Close()
                         Dim col As Integer = -1
@@ -1165,10 +1165,10 @@ Partial Public Class frmHome
                         ' into its place is not skipped. col keeps the ColID of the last column
                         ' copied.
                         While intI <> dtDes.Rows.Count
-                            rs1.Open("select * from LTValue where LTID='" & Split(TreeTemplate.SelectedNode.Tag, ",")(1) & "' and ColID=" & dtDes.Rows(intI).Item("ColID") & " order by DataId asc", con, LockType.Locktype_ReadOnly)
+                            rs1.Open("select * from LTValue where LTID='" & Split(TreeTemplate.SelectedNode.Tag, ",")(1) & "' and ColID=" & dtDes.Rows(intI).Item("ColID") & " order by DataId asc", con, LockType.[ReadOnly])
                             If rs1.Count > 0 Then
                                 col = Val(dtDes.Rows(intI).Item("ColID"))
-                                rec.Open("select * from LTValue", con, LockType.Locktype_Optimistic)
+                                rec.Open("select * from LTValue", con, LockType.Optimistic)
                                 rs1.MoveFirst()
                                 While Not rs1.EOF
                                     rec.AddNew()
@@ -1198,8 +1198,8 @@ Partial Public Class frmHome
                         ' rows. Example: if col has 3 rows and 2 columns remain, 6 LTValue rows
                         ' are added, each holding DefaultValue of its column's DataType.
                         If col <> -1 Then
-                            rs1.Open("select * from LTValue where LTID='" & Split(TreeTemplate.SelectedNode.Tag, ",")(1) & "' and ColID='" & col & "' order by DataId asc", con, LockType.Locktype_Optimistic)
-                            rec.Open("Select * from LTValue", con, LockType.Locktype_Optimistic)
+                            rs1.Open("select * from LTValue where LTID='" & Split(TreeTemplate.SelectedNode.Tag, ",")(1) & "' and ColID='" & col & "' order by DataId asc", con, LockType.Optimistic)
+                            rec.Open("Select * from LTValue", con, LockType.Optimistic)
                             For intI = 0 To dtDes.Rows.Count - 1
                                 rs1.MoveFirst()
                                 While Not rs1.EOF

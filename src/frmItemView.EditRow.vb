@@ -69,7 +69,7 @@ Partial Public Class frmItemView
             ' Each field of the item is stored as a separate LTValue record, ordered by ItemCode.
             ' The records are walked in step with the columns of strColName, so the query must
             ' return at least one record per column.
-            rec.Open("Select Value,Ident,ParentId,ItemCode From LTValue Where LTID='" & Replace(lblLTID.Text, "'", "''") & "' And DataID= " & CStr(Val(dr(1))) & " Order By ItemCode", con, 3)
+            rec.Open("Select Value,Ident,ParentId,ItemCode From LTValue Where LTID='" & Replace(lblLTID.Text, "'", "''") & "' And DataID= " & CStr(Val(dr(1))) & " Order By ItemCode", con, InTheHand.AdoceNet.LockType.Optimistic)
             rec.MoveFirst()
             For intI = 0 To UBound(Split(objReadWrite.strColName, ","))
                 rec.Fields("Value").Value = dr(intI + 4)

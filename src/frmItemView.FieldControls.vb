@@ -374,7 +374,7 @@ Partial Public Class frmItemView
             c = New AdoceCommand("delete from CategoryMaster where LTID='" & Replace(Trim(lblLTID.Text), "'", "''") & "' and ColID=" & id & " ", con)
             re = c.ExecuteReader
             re.Close()
-            rec.Open("Select * From CategoryMaster ", con, LockType.adLockOptimistic)
+            rec.Open("Select * From CategoryMaster ", con, LockType.Optimistic)
             ' One row is written per list entry, in list order. The "Edit Values...." entry is
             ' never stored because it lives only in the combo table.
             For intI = 0 To lstValue.Items.Count - 1

@@ -110,7 +110,7 @@ dataid:
                                 objReadWrite.dtGrid.AcceptChanges()
                                 ' Its stored rows move under the new item too, as deleteRec moves
                                 ' children in LTValue.
-                                rec.Open("Select * From LTValue", con, 3)
+                                rec.Open("Select * From LTValue", con, LockType.Optimistic)
                                 Do While Not rec.EOF
                                     If rec.Fields("LTID").Value = lblLTID.Text And Val(rec.Fields("DataID").Value) = Val(drOther.Item(1)) Then
                                         rec.Fields("ParentId").Value = Val(Me.dr.Item("NodeID"))
@@ -185,7 +185,7 @@ dataid:
             End If
             rec.Close()
 
-            rec.Open("Select * From LTValue", con, 3)
+            rec.Open("Select * From LTValue", con, LockType.Optimistic)
             ' One LTValue row per entry in strColName. ColID and the value come from the same
             ' position in strColID and in dr columns 4 onward, so these lists must line up.
             For intI = 0 To Split(objReadWrite.strColName, ",").Length - 1

@@ -106,7 +106,7 @@ Public Class frmPassword
             Else
                 objListName = objHome.TreeTemplate
             End If
-            rec.Open("Select * from Master Where LTID='" & Replace(Split(objListName.SelectedNode.Tag, ",")(1), "'", "''") & "' ", con, 3)
+            rec.Open("Select * from Master Where LTID='" & Replace(Split(objListName.SelectedNode.Tag, ",")(1), "'", "''") & "' ", con, LockType.Optimistic)
             rec.Fields("Password").Value = ""
             rec.Update()
             rec.Close()
@@ -152,7 +152,7 @@ Public Class frmPassword
                     MsgBox("Please renter the correct password")
                     Exit Sub
                 End If
-                rec.Open("Select * from Master Where LTID='" & Replace(Split(objListName.SelectedNode.Tag, ",")(1), "'", "''") & "' ", con, 3)
+                rec.Open("Select * from Master Where LTID='" & Replace(Split(objListName.SelectedNode.Tag, ",")(1), "'", "''") & "' ", con, LockType.Optimistic)
 
                 rec.Fields("Password").Value = Trim(txtPass.Text)
                 rec.Update()

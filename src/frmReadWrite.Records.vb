@@ -192,7 +192,7 @@ Partial Public Class frmReadWrite
                             dtGrid.AcceptChanges()
                             ' Doubling single quotes keeps the list ID inside the SQL string
                             ' literal. DataID is passed through Val, so it is always numeric.
-                            rec.Open("Select * From LTValue Where ParentId= " & Val(dtShowGrid.Rows(tableRowIndex).Item(1)) & " And LTID='" & Replace(lblLTID.Text, "'", "''") & "' ", con, InTheHand.AdoceNet.LockType.adLockOptimistic)
+                            rec.Open("Select * From LTValue Where ParentId= " & Val(dtShowGrid.Rows(tableRowIndex).Item(1)) & " And LTID='" & Replace(lblLTID.Text, "'", "''") & "' ", con, InTheHand.AdoceNet.LockType.Optimistic)
                             If rec.Count > 0 Then
                                 rec.MoveFirst()
                                 For Module2.I = 0 To rec.Count - 1
@@ -214,7 +214,7 @@ Partial Public Class frmReadWrite
                                 dr.AcceptChanges()
                             Next
                             dtGrid.AcceptChanges()
-                            rec.Open("Select * From LTValue Where ParentId= " & Val(dtShowGrid.Rows(tableRowIndex).Item(1)) & " And LTID='" & Replace(lblLTID.Text, "'", "''") & "' ", con, InTheHand.AdoceNet.LockType.adLockOptimistic)
+                            rec.Open("Select * From LTValue Where ParentId= " & Val(dtShowGrid.Rows(tableRowIndex).Item(1)) & " And LTID='" & Replace(lblLTID.Text, "'", "''") & "' ", con, InTheHand.AdoceNet.LockType.Optimistic)
                             If rec.Count > 0 Then
                                 rec.MoveFirst()
                                 For Module2.I = 0 To rec.Count - 1

@@ -171,7 +171,7 @@ Partial Public Class frmReadWrite
                 intItemCode = 1
             End If
             rec1.Close()
-            rec1.Open("Select * from LTVALUE", con, LockType.adLockOptimistic)
+            rec1.Open("Select * from LTVALUE", con, LockType.Optimistic)
             ' One LTValue row per item per value column, each with its own ItemCode; 3 items with
             ' 6 value columns give 18 rows, starting at the highest ItemCode plus one.
             For j = 0 To dtGrid.Rows.Count - 1
@@ -205,7 +205,7 @@ Partial Public Class frmReadWrite
                                 Strchk = "Select * from Details where LTID='" & SqlText(Trim(lblLTID.Text)) & "' and ColID=" & Val(Split(strColID, ",")(j)) & " "
                                 ' The Details row for this list and column must already exist, or
                                 ' the update fails and falls through to the catch.
-                                rec1.Open("Select * From Details Where LTID='" & SqlText(Trim(lblLTID.Text)) & "' And colid =" & Val(Split(strColID, ",")(j)) & " ", con, LockType.adLockOptimistic)
+                                rec1.Open("Select * From Details Where LTID='" & SqlText(Trim(lblLTID.Text)) & "' And colid =" & Val(Split(strColID, ",")(j)) & " ", con, LockType.Optimistic)
                                 rec1.Fields("IsDefault").Value = True
                                 rec1.Update()
                                 rec1.Close()
@@ -216,7 +216,7 @@ Partial Public Class frmReadWrite
                         For j = 0 To Split(strColName, ",").Length - 2
                             If Split(strTree, ",")(intI) = Split(strColName, ",")(j) Then
                                 Strchk2 = "Select * from Details where LTID='" & SqlText(Trim(lblLTID.Text)) & "' and ColID=" & Val(Split(strColID, ",")(j)) & " "
-                                rec1.Open("Select * From Details Where LTID='" & SqlText(Trim(lblLTID.Text)) & "' And colid =" & Val(Split(strColID, ",")(j)) & " ", con, LockType.adLockOptimistic)
+                                rec1.Open("Select * From Details Where LTID='" & SqlText(Trim(lblLTID.Text)) & "' And colid =" & Val(Split(strColID, ",")(j)) & " ", con, LockType.Optimistic)
                                 rec1.Fields("IsDefault").Value = False
                                 rec1.Update()
                                 rec1.Close()
@@ -316,7 +316,7 @@ line:
                     dr(1) = 1
                 End If
                 rec.Close()
-                rec.Open("Select * From LTValue", con, LockType.adLockOptimistic)
+                rec.Open("Select * From LTValue", con, LockType.Optimistic)
                 For intI = 0 To Split(strColName, ",").Length - 1
                     rec.AddNew()
                     rec.Fields("ItemCode").Value = j
@@ -376,7 +376,7 @@ line:
 
                     ' The note is stored in the LTValue row whose ColID is 9; if that row is
                     ' missing, only the in-memory copy changes.
-                    rec.Open("Select Value From LTValue Where LTID='" & SqlText(lblLTID.Text) & "' And DataID=" & dtShowGrid.Rows(tableRowIndex)(1) & " And ColID= " & 9 & " ", con, LockType.adLockOptimistic)
+                    rec.Open("Select Value From LTValue Where LTID='" & SqlText(lblLTID.Text) & "' And DataID=" & dtShowGrid.Rows(tableRowIndex)(1) & " And ColID= " & 9 & " ", con, LockType.Optimistic)
                     If rec.Count > 0 Then
                         rec.Fields(0).Value = Trim(objNoteView.txtNote.Text)
                         rec.Update()
@@ -397,7 +397,7 @@ line:
                     ' Row 0 is the header, so no item is stored for it.
                     If treeTableRowIndex > 0 Then
                         Dim str As String = "Select Value From LTValue Where LTID='" & SqlText(lblLTID.Text) & "' And DataID=" & Val(flgGrid(treeTableRowIndex, 1)) & " And ColID= " & 9 & " "
-                        rec.Open("Select Value From LTValue Where LTID='" & SqlText(lblLTID.Text) & "' And DataID=" & Val(flgGrid(treeTableRowIndex, 1)) & " And ColID= " & 9 & " ", con, LockType.adLockOptimistic)
+                        rec.Open("Select Value From LTValue Where LTID='" & SqlText(lblLTID.Text) & "' And DataID=" & Val(flgGrid(treeTableRowIndex, 1)) & " And ColID= " & 9 & " ", con, LockType.Optimistic)
                         If rec.Count > 0 Then
                             rec.Fields(0).Value = Trim(objNoteView.txtNote.Text)
                             rec.Update()

@@ -97,7 +97,7 @@ Public Class frmWizardTemplate
 
             ' This must run after addnode. The new template's LTID is taken from the row with the
             ' highest ItemCode, so it depends on that row being the one just added.
-            rec.Open("Select LTID from Master order by ItemCode asc", con, LockType.adLockReadOnly)
+            rec.Open("Select LTID from Master order by ItemCode asc", con, LockType.[ReadOnly])
             rec.MoveLast()
             templateLTID = rec.Fields(0).Value
 

@@ -11,10 +11,6 @@ Namespace InTheHand.AdoceNet
     Public Enum LockType
         [ReadOnly] = 1
         Optimistic = 3
-        Locktype_ReadOnly = 1
-        Locktype_Optimistic = 3
-        adLockReadOnly = 1
-        adLockOptimistic = 3
     End Enum
 
     Public Class Recordset
