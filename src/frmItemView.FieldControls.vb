@@ -54,12 +54,12 @@ Partial Public Class frmItemView
                         ' "State" uses three states, and showValues maps stored "0", "1" and
                         ' anything else onto them.
                         chkBox(intI).ThreeState = True
-                        curConrols(intI) = chkBox(intI)
-                        pnlCtl.Controls.Add(curConrols(intI))
-                        curConrols(intI).Width = 140
-                        curConrols(intI).Top = lbl(intI).Top
+                        curControls(intI) = chkBox(intI)
+                        pnlCtl.Controls.Add(curControls(intI))
+                        curControls(intI).Width = 140
+                        curControls(intI).Top = lbl(intI).Top
                         ' 75 = the 72-pixel label width plus a 3-pixel gap.
-                        curConrols(intI).Left = lbl(intI).Left + 75
+                        curControls(intI).Left = lbl(intI).Left + 75
                         chkBox(intI).Show()
                     Case "Category"
                         'shud make a combo box
@@ -67,7 +67,7 @@ Partial Public Class frmItemView
                         ReDim Preserve cbo(intI)
                         cbo(intI) = New ComboBox
                         txtBox(intI) = New TextBox
-                        curConrols(intI) = cbo(intI)
+                        curControls(intI) = cbo(intI)
                         pnlCtl.Controls.Add(cbo(intI))
                         pnlCtl.Controls.Add(txtBox(intI))
                         With txtBox(intI)
@@ -102,7 +102,7 @@ Partial Public Class frmItemView
                         ReDim Preserve cbo(intI)
                         cbo(intI) = New ComboBox
                         txtBoxN(intI) = New TextBox
-                        curConrols(intI) = cbo(intI)
+                        curControls(intI) = cbo(intI)
                         pnlCtl.Controls.Add(cbo(intI))
                         pnlCtl.Controls.Add(txtBoxN(intI))
                         With txtBoxN(intI)
@@ -132,24 +132,24 @@ Partial Public Class frmItemView
                     Case "Date"
                         ReDim Preserve m_picker(intI)
                         m_picker(intI) = New DateTimePickerControl.DateTimePicker()
-                        curConrols(intI) = m_picker(intI)
-                        pnlCtl.Controls.Add(curConrols(intI))
-                        curConrols(intI).Width = 140
-                        curConrols(intI).Height = 22
-                        curConrols(intI).Top = lbl(intI).Top
-                        curConrols(intI).Left = lbl(intI).Left + 75
+                        curControls(intI) = m_picker(intI)
+                        pnlCtl.Controls.Add(curControls(intI))
+                        curControls(intI).Width = 140
+                        curControls(intI).Height = 22
+                        curControls(intI).Top = lbl(intI).Top
+                        curControls(intI).Left = lbl(intI).Left + 75
                         AddHandler m_picker(intI).ValueChanged, AddressOf date_picker_ValueChanged
                         m_picker(intI).Show()
 
                     Case "Image"
                         ReDim Preserve pictureBox(intI)
                         pictureBox(intI) = New PictureBox()
-                        curConrols(intI) = pictureBox(intI)
-                        pnlCtl.Controls.Add(curConrols(intI))
-                        curConrols(intI).Width = 140
-                        curConrols(intI).Height = lbl(intI).Height
-                        curConrols(intI).Top = lbl(intI).Top
-                        curConrols(intI).Left = lbl(intI).Left + 75
+                        curControls(intI) = pictureBox(intI)
+                        pnlCtl.Controls.Add(curControls(intI))
+                        curControls(intI).Width = 140
+                        curControls(intI).Height = lbl(intI).Height
+                        curControls(intI).Top = lbl(intI).Top
+                        curControls(intI).Left = lbl(intI).Left + 75
                         AddHandler pictureBox(intI).Click, AddressOf PicBox_Click
                         pictureBox(intI).Show()
 
@@ -157,11 +157,11 @@ Partial Public Class frmItemView
                         'shud make a text box
                         ReDim Preserve txtBoxN(intI)
                         txtBoxN(intI) = New TextBox
-                        curConrols(intI) = txtBoxN(intI)
-                        pnlCtl.Controls.Add(curConrols(intI))
-                        curConrols(intI).Width = 140
-                        curConrols(intI).Top = lbl(intI).Top
-                        curConrols(intI).Left = lbl(intI).Left + 75
+                        curControls(intI) = txtBoxN(intI)
+                        pnlCtl.Controls.Add(curControls(intI))
+                        curControls(intI).Width = 140
+                        curControls(intI).Top = lbl(intI).Top
+                        curControls(intI).Left = lbl(intI).Left + 75
 
                         AddHandler txtBoxN(intI).GotFocus, AddressOf TextboxN_GotFocus
                         AddHandler txtBoxN(intI).KeyPress, AddressOf TextboxN_KeyPress
@@ -171,11 +171,11 @@ Partial Public Class frmItemView
                         'shud make a text box
                         ReDim Preserve txtBoxN(intI)
                         txtBoxN(intI) = New TextBox
-                        curConrols(intI) = txtBoxN(intI)
-                        pnlCtl.Controls.Add(curConrols(intI))
-                        curConrols(intI).Width = 140
-                        curConrols(intI).Top = lbl(intI).Top
-                        curConrols(intI).Left = lbl(intI).Left + 75
+                        curControls(intI) = txtBoxN(intI)
+                        pnlCtl.Controls.Add(curControls(intI))
+                        curControls(intI).Width = 140
+                        curControls(intI).Top = lbl(intI).Top
+                        curControls(intI).Left = lbl(intI).Left + 75
 
                         AddHandler txtBoxN(intI).GotFocus, AddressOf TextboxN_GotFocus
                         AddHandler txtBoxN(intI).KeyPress, AddressOf TextboxN_KeyPress
@@ -186,9 +186,9 @@ Partial Public Class frmItemView
                         'shud make a text box
                         ReDim Preserve txtBox(intI)
                         txtBox(intI) = New TextBox
-                        curConrols(intI) = txtBox(intI)
-                        pnlCtl.Controls.Add(curConrols(intI))
-                        curConrols(intI).Width = 140
+                        curControls(intI) = txtBox(intI)
+                        pnlCtl.Controls.Add(curControls(intI))
+                        curControls(intI).Width = 140
                         txtBox(intI).Top = lbl(intI).Top
                         txtBox(intI).Left = lbl(intI).Left + 75
 
@@ -202,11 +202,11 @@ Partial Public Class frmItemView
                         ReDim Preserve chkBox(intI)
                         chkBox(intI) = New CheckBox
                         chkBox(intI).ThreeState = False
-                        curConrols(intI) = chkBox(intI)
-                        pnlCtl.Controls.Add(curConrols(intI))
-                        curConrols(intI).Width = 140
-                        curConrols(intI).Top = lbl(intI).Top
-                        curConrols(intI).Left = lbl(intI).Left + 75
+                        curControls(intI) = chkBox(intI)
+                        pnlCtl.Controls.Add(curControls(intI))
+                        curControls(intI).Width = 140
+                        curControls(intI).Top = lbl(intI).Top
+                        curControls(intI).Left = lbl(intI).Left + 75
                         chkBox(intI).Show()
                     ' An unrecognised type still gets its label but no input control.
                     Case Else

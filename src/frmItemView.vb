@@ -17,13 +17,13 @@ Partial Public Class frmItemView
     ''' </summary>
     Dim isLoaded(24) As Boolean
     ''' <summary>
-    ''' ImageIndexes and curConrols each hold 26 slots, indexes 0 to 25. That is one more than
+    ''' ImageIndexes and curControls each hold 26 slots, indexes 0 to 25. That is one more than
     ''' isLoaded.
     ''' </summary>
     Public ImageIndexes(25) As Short
     Dim dt As DataTable
     Dim dr As DataRow
-    Dim curConrols(25) As Control
+    Dim curControls(25) As Control
     Dim ds As DataSet
     Dim bln_from_values As Boolean
     Private id As Integer

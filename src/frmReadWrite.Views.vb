@@ -253,16 +253,16 @@ Partial Public Class frmReadWrite
   End Sub
   Private Sub delete(ByVal trNode As TreeNode)
     Try
-      Dim chillNode As TreeNode
+      Dim childNode As TreeNode
       Dim i As Integer
       Dim cmdDelete As AdoceCommand
       If trNode.Nodes.Count > 0 Then
         ' Children are handled before their parent, so a checked subtree is deleted from the
         ' bottom up. The loop walks a copy, as checked children leave trNode.Nodes.
-        For Each chillNode In New ArrayList(trNode.Nodes)
-          delete(chillNode)
-          If chillNode.Checked Then
-            trNode.Nodes.Remove(chillNode)
+        For Each childNode In New ArrayList(trNode.Nodes)
+          delete(childNode)
+          If childNode.Checked Then
+            trNode.Nodes.Remove(childNode)
           End If
         Next
       End If

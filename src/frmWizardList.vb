@@ -1022,7 +1022,7 @@ generateKey:
                 Me.pnlFolder.Visible = True
                 Me.pnlFolder.BringToFront()
 
-                disble()
+                disable()
             End If
 
         Catch ex As Exception
@@ -1068,7 +1068,7 @@ generateKey:
             dr.Item(2) = "Text"
             dtDes.Rows.Add(dr)
             dtDes.AcceptChanges()
-            disble()
+            disable()
 
         Catch ex As Exception
         End Try
@@ -1399,7 +1399,7 @@ generateKey:
     ''' <summary>
     ''' Locks the template and column panels while pnlFolder is shown.
     ''' </summary>
-    Private Sub disble()
+    Private Sub disable()
         Me.pnlWizardColumns.Enabled = False
         Me.pnlWizardTree.Enabled = False
 
