@@ -274,7 +274,7 @@ Partial Public Class frmHome
     ''' The Options menu is rebuilt per mode. With 0 (Lists), MenuItem13 and MenuItem19 are left
     ''' out; any other value adds them at the end.
     ''' </summary>
-    Private Sub menu_ITM(ByRef intI As Byte)
+    Private Sub fillOptionsMenu(ByRef intI As Byte)
         If intI = 0 Then
             Me.MenuItem2.MenuItems.Clear()
             Me.MenuItem2.MenuItems.Add(MenuItem18)
@@ -779,7 +779,7 @@ Partial Public Class frmHome
                 Me.PnlTemplate.Visible = False
                 Me.CmdNew.Text = "New List"
                 Me.LblType.Text = "Lists"
-                Call menu_ITM(0)
+                Call fillOptionsMenu(0)
                 objHome.Text = "MxList-Lists"
             Else
                 If Not isTemplateLoaded Then
@@ -790,7 +790,7 @@ Partial Public Class frmHome
                 Me.PnlTemplate.Visible = True
                 Me.LblType.Text = "Templates"
                 Me.CmdNew.Text = "New Template"
-                Call menu_ITM(1)
+                Call fillOptionsMenu(1)
                 objHome.Text = "MxList-Template"
             End If
         Catch ex As Exception

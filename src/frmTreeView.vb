@@ -231,8 +231,8 @@ Public Class frmTreeView
     Private Sub TreeItems_AfterCheck(ByVal sender As Object, ByVal e As System.Windows.Forms.TreeViewEventArgs) _
     Handles TreeItems.AfterCheck
         Try
-            ' Only a tap is handled here: check, checkparent and checkP set the boxes of the other
-            ' nodes and their rows themselves, and so does building the nodes.
+            ' Only a tap is handled here: checkChildren, checkparent and uncheckParents set the boxes
+            ' of the other nodes and their rows themselves, and so does building the nodes.
             If e.Action = TreeViewAction.Unknown Then Exit Sub
             Dim drGrid As DataRow()
             ' Tags are built as NodeID,ParentID, so Split(...)(0) is the node id. Tag "12,3" gives
@@ -254,11 +254,11 @@ Public Class frmTreeView
             '   either check the children of the item or UNCHECK its parents
 
             If e.Node.Checked = True Then
-                check(e.Node)
+                checkChildren(e.Node)
                 '   accordingly check, UNCHECK the parent
                 Call checkparent(e.Node)
             Else
-                Call checkP(e.Node)
+                Call uncheckParents(e.Node)
             End If
         Catch ex As Exception
         End Try
@@ -340,7 +340,7 @@ Public Class frmTreeView
     ''' Recurses through loaded children only. Descendants not yet expanded have no nodes, so their
     ''' grid rows are not changed.
     ''' </summary>
-    Private Sub check(ByRef trnode As TreeNode)
+    Private Sub checkChildren(ByRef trnode As TreeNode)
         Dim trn As TreeNode
         Dim drGrid As DataRow()
         Dim I As Integer
@@ -359,7 +359,7 @@ Public Class frmTreeView
                     Next I
                     objReadWrite.dtGrid.AcceptChanges()
                     '  recurse to do for every child
-                    check(trn)
+                    checkChildren(trn)
                     '    Find the checked box (and the grid one too)and clear it.
                 Else
                     drGrid = objReadWrite.dtGrid.Select("NodeId=" & Val(Split(trn.Tag, ",")(0)) & "  ")
@@ -417,7 +417,7 @@ Public Class frmTreeView
     ''' <summary>
     ''' Clears checked ancestors upward and stops at the first ancestor that is already unchecked.
     ''' </summary>
-    Private Sub checkP(ByRef trNode As TreeNode)
+    Private Sub uncheckParents(ByRef trNode As TreeNode)
         Dim val1 As String
         Dim drGrid As DataRow()
         Dim I As Integer
@@ -437,7 +437,7 @@ Public Class frmTreeView
                         dr.AcceptChanges()
                     Next I
                     objReadWrite.dtGrid.AcceptChanges()
-                    checkP(trNode.Parent)
+                    uncheckParents(trNode.Parent)
                 End If
             End If
         Catch ex As Exception
