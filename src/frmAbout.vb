@@ -33,7 +33,6 @@ Public Class frmAbout
     ''' </summary>
     Protected Function landscape()
         'scrn orientation
-        Dim resources As System.Resources.ResourceManager = New System.Resources.ResourceManager(GetType(frmAbout))
         With PictureBox1
             .Location = New System.Drawing.Point(10, 8)
             .Size = New System.Drawing.Size(60, 42)
@@ -69,7 +68,6 @@ Public Class frmAbout
     End Function
     Protected Function portrait()
         'scrn orientation
-        Dim resources As System.Resources.ResourceManager = New System.Resources.ResourceManager(GetType(frmAbout))
         With PictureBox1
             .Location = New System.Drawing.Point(10, 8)
             .Size = New System.Drawing.Size(60, 52)
@@ -102,7 +100,6 @@ Public Class frmAbout
     ''' </summary>
     Protected Function square()
         'scrn orientation
-        Dim resources As System.Resources.ResourceManager = New System.Resources.ResourceManager(GetType(frmAbout))
         With PictureBox1
             .Location = New System.Drawing.Point(10, 8)
             .Size = New System.Drawing.Size(60, 42)

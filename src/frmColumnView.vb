@@ -39,7 +39,6 @@ Public Class frmColumnView
     ''' Fixed coordinates for a screen wider than it is tall, applied from frmColumnView_Resize.
     ''' </summary>
     Protected Function landscape()
-        Dim resources As System.Resources.ResourceManager = New System.Resources.ResourceManager(GetType(frmColumnView))
         cmdUp.Bounds = New Rectangle(280, 30, 24, 24)
         cmdDown.Bounds = New Rectangle(280, 80, 24, 24)
         pnlCollums.Location = New System.Drawing.Point(0, 32)
@@ -75,7 +74,6 @@ Public Class frmColumnView
     End Function
 
     Protected Function portrait()
-        Dim resources As System.Resources.ResourceManager = New System.Resources.ResourceManager(GetType(frmColumnView))
         pnlCollums.Location = New System.Drawing.Point(0, 28)
         pnlCollums.Size = New System.Drawing.Size(245, 236)
         lstCollumn.Location = New System.Drawing.Point(8, 5)
@@ -109,7 +107,6 @@ Public Class frmColumnView
     End Function
 
     Protected Function square()
-        Dim resources As System.Resources.ResourceManager = New System.Resources.ResourceManager(GetType(frmColumnView))
         pnlCollums.Location = New System.Drawing.Point(0, 32)
         pnlCollums.Size = New System.Drawing.Size(239, 128)
         cmdUp.Bounds = New Rectangle(211, 20, 24, 24)

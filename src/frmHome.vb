@@ -49,7 +49,6 @@ Partial Public Class frmHome
     ''' Fixed pixel layout used when the screen is taller than wide.
     ''' </summary>
     Protected Function portrait() As Object
-        Dim resources As System.Resources.ResourceManager = New System.Resources.ResourceManager(GetType(frmHome))
         PnlList.Location = New System.Drawing.Point(0, 24)
         PnlList.Size = New System.Drawing.Size(240, 212)
         TreeList.Size = New System.Drawing.Size(240, 212)
@@ -88,7 +87,6 @@ Partial Public Class frmHome
     ''' Fixed pixel layout used when the screen is wider than tall.
     ''' </summary>
     Protected Function landscape() As Object
-        Dim resources As System.Resources.ResourceManager = New System.Resources.ResourceManager(GetType(frmHome))
         PnlList.Location = New System.Drawing.Point(0, 25)
         PnlList.Size = New System.Drawing.Size(320, 130)
         TreeList.Size = New System.Drawing.Size(320, 130)
@@ -125,7 +123,6 @@ Partial Public Class frmHome
     ''' Fixed pixel layout used when the screen's width and height are equal.
     ''' </summary>
     Protected Function Square() As Object
-        Dim resources As System.Resources.ResourceManager = New System.Resources.ResourceManager(GetType(frmHome))
         PnlList.Location = New System.Drawing.Point(0, 25)
         PnlList.Size = New System.Drawing.Size(239, 130)
         TreeList.Size = New System.Drawing.Size(239, 130)

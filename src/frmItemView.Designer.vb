@@ -189,7 +189,6 @@ Partial Public Class frmItemView
     ''' previous arrangement. It returns Nothing.
     ''' </summary>
     Protected Function portrait()
-        Dim resources As System.Resources.ResourceManager = New System.Resources.ResourceManager(GetType(frmItemView))
         ' At x 224 the 16-wide buttons sit just right of pnlCtl (0 to 222) and end at 240, the
         ' width of Panel2 and Panel3.
         cmdUp.Bounds = New System.Drawing.Rectangle(224, 26, 16, 16)

@@ -6,7 +6,6 @@ Partial Public Class frmItemView
     ''' set here, so any control state is kept.
     ''' </summary>
     Protected Function landscape()
-        Dim resources As System.Resources.ResourceManager = New System.Resources.ResourceManager(GetType(frmItemView))
         ' The panel starts at Top 26, which is the limit where the Up button stops. Its 440 height
         ' is taller than the form, so the two arrow buttons scroll it.
         Me.pnlCtl.Location = New System.Drawing.Point(0, 26)
@@ -85,7 +84,6 @@ Partial Public Class frmItemView
     ''' narrower widths.
     ''' </summary>
     Protected Function square()
-        Dim resources As System.Resources.ResourceManager = New System.Resources.ResourceManager(GetType(frmItemView))
         ' The panel spans x -15 to 205, so the arrows at x 207 sit just past its right edge.
         Me.cmdUp.Bounds = New Rectangle(207, 26, 16, 16)
         Me.cmdDown.Bounds = New Rectangle(207, 130, 16, 16)

@@ -13,7 +13,6 @@ Partial Public Class frmNoteView
     ''' Portrait keeps the current ClientSize, while landscape and square set it.
     ''' </summary>
     Protected Function Portrait()
-        Dim resources As System.Resources.ResourceManager = New System.Resources.ResourceManager(GetType(frmNoteView))
 
         Panel1.Location = New System.Drawing.Point(-2, 1)
         Panel1.Size = New System.Drawing.Size(245, 40)
@@ -29,7 +28,6 @@ Partial Public Class frmNoteView
 
     End Function
     Protected Function landscape()
-        Dim resources As System.Resources.ResourceManager = New System.Resources.ResourceManager(GetType(frmNoteView))
 
         Panel1.Location = New System.Drawing.Point(0, 1)
         Panel1.Size = New System.Drawing.Size(320, 40)
@@ -46,7 +44,6 @@ Partial Public Class frmNoteView
     ''' These sizes match the designer layout of 234 by 166.
     ''' </summary>
     Protected Function square()
-        Dim resources As System.Resources.ResourceManager = New System.Resources.ResourceManager(GetType(frmNoteView))
 
         Panel1.Location = New System.Drawing.Point(0, 0)
         Panel1.Size = New System.Drawing.Size(240, 30)

@@ -179,7 +179,6 @@ Partial Public Class frmReadWrite
 
     Protected Function Portrait()
 
-        Dim resources As System.Resources.ResourceManager = New System.Resources.ResourceManager(GetType(frmReadWrite))
         Me.pnlGrid.Location = New System.Drawing.Point(0, 26)
         Me.pnlGrid.Size = New System.Drawing.Size(240, 246)
         Me.flgGrid.Location = New System.Drawing.Point(0, 26)
@@ -208,7 +207,6 @@ Partial Public Class frmReadWrite
 
     End Function
     Protected Function landscape()
-        Dim resources As System.Resources.ResourceManager = New System.Resources.ResourceManager(GetType(frmReadWrite))
         Me.pnlGrid.Location = New System.Drawing.Point(0, 26)
         Me.pnlGrid.Size = New System.Drawing.Size(320, 158)
         Me.flgGrid.Location = New System.Drawing.Point(1, 26)
@@ -238,7 +236,6 @@ Partial Public Class frmReadWrite
     End Function
 
     Protected Function square()
-        Dim resources As System.Resources.ResourceManager = New System.Resources.ResourceManager(GetType(frmReadWrite))
         Me.pnlGrid.Location = New System.Drawing.Point(0, 24)
         Me.pnlGrid.Size = New System.Drawing.Size(240, 164)
         Me.cboNavigation.Location = New System.Drawing.Point(96, 4)

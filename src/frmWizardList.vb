@@ -39,7 +39,6 @@ Public Class frmWizardList
     ''' new control must be added to all three.
     ''' </summary>
     Protected Function landscape()
-        Dim resources As System.Resources.ResourceManager = New System.Resources.ResourceManager(GetType(frmWizardList))
         Me.cmdUp.Bounds = New System.Drawing.Rectangle(270, 50, 24, 24)
         Me.cmdDown.Bounds = New System.Drawing.Rectangle(270, 120, 24, 24)
 
@@ -119,7 +118,6 @@ Public Class frmWizardList
         Me.ClientSize = New System.Drawing.Size(318, 188)
     End Function
     Protected Function portrait()
-        Dim resources As System.Resources.ResourceManager = New System.Resources.ResourceManager(GetType(frmWizardList))
         Me.cmdUp.Bounds = New System.Drawing.Rectangle(215, 90, 24, 24)
         Me.cmdDown.Bounds = New System.Drawing.Rectangle(215, 130, 24, 24)
 
@@ -200,7 +198,6 @@ Public Class frmWizardList
 
     End Function
     Protected Function square()
-        Dim resources As System.Resources.ResourceManager = New System.Resources.ResourceManager(GetType(frmWizardList))
         Me.cmdUp.Bounds = New System.Drawing.Rectangle(205, 50, 24, 24)
         Me.cmdDown.Bounds = New System.Drawing.Rectangle(205, 90, 24, 24)
 

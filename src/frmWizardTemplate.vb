@@ -18,7 +18,6 @@ Public Class frmWizardTemplate
 
 #Region "Screen Portrait"
     Protected Function portrait()
-        Dim resources As System.Resources.ResourceManager = New System.Resources.ResourceManager(GetType(frmWizardTemplate))
         TreeList.Location = New System.Drawing.Point(1, 26)
         TreeList.Size = New System.Drawing.Size(237, 110)
         txtName.Location = New System.Drawing.Point(51, 140)
@@ -39,7 +38,6 @@ Public Class frmWizardTemplate
 
 #Region "Screen SQUARE(HVGA)"
     Protected Function square()
-        Dim resources As System.Resources.ResourceManager = New System.Resources.ResourceManager(GetType(frmWizardTemplate))
         TreeList.Location = New System.Drawing.Point(2, 20)
         TreeList.Size = New System.Drawing.Size(232, 40)
         ImageList1.ImageSize = New System.Drawing.Size(16, 16)
@@ -59,7 +57,6 @@ Public Class frmWizardTemplate
 
 #Region "Screen LANDSCAPE(QVGA)"
     Protected Function landscape()
-        Dim resources As System.Resources.ResourceManager = New System.Resources.ResourceManager(GetType(frmWizardTemplate))
         TreeList.Location = New System.Drawing.Point(1, 26)
         TreeList.Size = New System.Drawing.Size(311, 50)
         ImageList1.ImageSize = New System.Drawing.Size(16, 16)
